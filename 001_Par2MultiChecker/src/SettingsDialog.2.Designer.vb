@@ -1,0 +1,52 @@
+Partial Class SettingsDialog
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage_Main As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox_Delete As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox_GUI As System.Windows.Forms.GroupBox
+    Friend WithEvents TabPage_RARExtractionSettings As System.Windows.Forms.TabPage
+    Friend WithEvents TextBox_Delete_UnwantedExtensions As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox_Monitor As System.Windows.Forms.GroupBox
+    Friend WithEvents TabPage_FolderSettings As System.Windows.Forms.TabPage
+    Friend WithEvents Button_OK As System.Windows.Forms.Button
+    Friend WithEvents Label_Monitor_PushMinutes As System.Windows.Forms.Label
+    Friend WithEvents NumericUpDown_Monitor_ScanMinutes As System.Windows.Forms.NumericUpDown
+    Friend WithEvents GroupBox_RARExtractionSettings As System.Windows.Forms.GroupBox
+    Friend WithEvents TextBox_RARExtraction_Contains As System.Windows.Forms.TextBox
+    Friend WithEvents Button_BrowseRARExtractionPath As System.Windows.Forms.Button
+    Friend WithEvents TextBox_RARExtraction_Path As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox_AppendSettings As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox_FolderMoveSettings As System.Windows.Forms.GroupBox
+    Friend WithEvents Button_FolderSettings_BrowsePath As System.Windows.Forms.Button
+    Friend WithEvents TextBox_FolderSettings_MovePath As System.Windows.Forms.TextBox
+    Friend WithEvents Label_Errors As System.Windows.Forms.Label
+    Friend WithEvents GroupBox_FolderRenameSettings As System.Windows.Forms.GroupBox
+    Friend WithEvents TextBox_FolderSettings_UnwantedCharacters As System.Windows.Forms.TextBox
+    Friend WithEvents Button_FolderSettings_RemoveGroup As System.Windows.Forms.Button
+    Friend WithEvents Button_FolderSettings_AddGroup As System.Windows.Forms.Button
+    Friend WithEvents ComboBox_FolderSettings_FixGroupNames As System.Windows.Forms.ComboBox
+    Friend WithEvents CheckBox_GUI_DragDropAll As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_GUI_ShowDetails As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_GUI_PushStart As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_GUI_ExpandScrollDetails As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_GUI_ShowDoneDialog As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_GUI_ShowOnTop As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_Delete_RARArchives As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_Delete_SplitedFiles As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_Delete_PAR2VolFiles As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_Delete_PAR2Files As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_Delete_Permanently As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_Delete_UnwantedExtensions As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_Delete_AllFilesAfterUnRAR As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_Monitor_PushStart As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_RARExtraction_AutoExtract As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_RARExtraction_AnotherPath As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_RARExtraction_SamePath As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_RARExtraction_JustAsIs As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_RARExtraction_AppendAchiveName As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_RARExtraction_AppendFolderName As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_FolderSettings_Move As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_FolderSettings_UnwantedCharacters As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_FolderSettings_RenameAddSize As System.Windows.Forms.CheckBox
+End Class

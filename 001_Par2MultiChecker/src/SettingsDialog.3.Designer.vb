@@ -1,0 +1,55 @@
+Partial Class SettingsDialog
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CheckBox_FolderSettings_FixGroupNames As System.Windows.Forms.CheckBox
+    Friend WithEvents BackgroundWorker_Updates As System.ComponentModel.BackgroundWorker
+    Friend WithEvents Timer_Monitor As System.Windows.Forms.Timer
+    Friend WithEvents CheckBox_GUI_CollapseDetails As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox_RenameExtractedFiles As System.Windows.Forms.GroupBox
+    Friend WithEvents TextBox_RARExtraction_UnwantedCharacters As System.Windows.Forms.TextBox
+    Friend WithEvents CheckBox_RARExtraction_RenameExtractedFiles As System.Windows.Forms.CheckBox
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents CheckBox_RARExtraction_EnableSmartExtractions As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_GUI_RememberSizeLocation As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_GUI_FlashPlayBeepSound As System.Windows.Forms.CheckBox
+    Friend WithEvents TabPage_Misc As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox_Updates As System.Windows.Forms.GroupBox
+    Friend WithEvents Button_CheckForUpdates As System.Windows.Forms.Button
+    Friend WithEvents GroupBox_AssociateFiles As System.Windows.Forms.GroupBox
+    Friend WithEvents Button_AssociateNo As System.Windows.Forms.Button
+    Friend WithEvents Button_AssociateYes As System.Windows.Forms.Button
+    Friend WithEvents TextBox_Monitor_Path As System.Windows.Forms.TextBox
+    Friend WithEvents CheckBox_Monitor_SearchPath As System.Windows.Forms.CheckBox
+    Friend WithEvents Label_Monitor_SearchMinutes As System.Windows.Forms.Label
+    Friend WithEvents NumericUpDown_Monitor_PathMinutes As System.Windows.Forms.NumericUpDown
+    Friend WithEvents ErrorProvider1 As System.Windows.Forms.ErrorProvider
+    Friend WithEvents CheckBox_GUI_StoreHashInAppData As System.Windows.Forms.CheckBox
+    Friend WithEvents Button_Monitor_BrowsePath As System.Windows.Forms.Button
+    Friend WithEvents Timer_MonitorPath As System.Windows.Forms.Timer
+    Friend WithEvents CheckBox_GUI_DragDropSubs As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_Folder_RenameAndAddSizeDupe As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_Folder_MoveDupe As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_GUI_DragDropSFVMD5 As System.Windows.Forms.CheckBox
+    Friend WithEvents Button_UseRecommendedSettings As System.Windows.Forms.Button
+    Friend WithEvents CheckBox_GUI_SnapToScreenBorder As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_GUI_Use2Process As System.Windows.Forms.CheckBox
+    Friend WithEvents Label_MustAdmin As System.Windows.Forms.Label
+    Friend WithEvents TabPage_Logger As System.Windows.Forms.TabPage
+    Friend WithEvents Button_SaveLog As System.Windows.Forms.Button
+    Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
+    Friend WithEvents CheckBox_IncludeFilesInSubFolders As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox_SmartExtractions As System.Windows.Forms.GroupBox
+    Friend WithEvents CheckBox_Delete_ZIPFiles As System.Windows.Forms.CheckBox
+    Friend WithEvents TabPage_ZIPExtractionSettings As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox_Zip_SmartUnZip As System.Windows.Forms.GroupBox
+    Friend WithEvents CheckBox_Zip_SmartUnzip As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox_Zip_AppendSettings As System.Windows.Forms.GroupBox
+    Friend WithEvents RadioButton_Zip_AppendFolder As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton_Zip_JustAsIs As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton_Zip_AppendArchive As System.Windows.Forms.RadioButton
+    Friend WithEvents GroupBox_Zip_Settings As System.Windows.Forms.GroupBox
+    Friend WithEvents RadioButton_Zip_None As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton_Zip_UnzipToAnotherPath As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton_Zip_UnzipToSamePath As System.Windows.Forms.RadioButton
+    Friend WithEvents Button_Zip_UnzipPathBrowser As System.Windows.Forms.Button
+End Class

@@ -1,0 +1,61 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Public Class SettingsDialog
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Every control field below is Nothing until InitializeComponent runs. Anything that reads or
+    ''' changes a control must come after this call.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            ' When disposing is False the call comes from the finalizer, and other managed objects
+            ' must not be touched. components stays Nothing when the designer added no
+            ' container-owned components.
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            ' This runs in Finally so the base form still releases its window handle and controls
+            ' if disposing the component container throws.
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Dim INI As New INIClass
+    Dim EmptyValue As Boolean
+    ''' <summary>
+    ''' Declared with Long, which is 64-bit in Visual Basic, so each argument is passed as a 64-bit
+    ''' value. Check the types against the native signature before calling this or changing the
+    ''' declaration.
+    ''' </summary>
+    Private Declare Sub SHChangeNotify Lib "shell32.dll" (ByVal wEventId As Long, ByVal uFlags As Long, ByVal dwItem1 As Long, ByVal dwItem2 As Long)
+    ''' <summary>
+    ''' The string is marshalled as a pointer to a UTF-16 buffer that is only valid for the duration
+    ''' of the call. The receiver must not keep the pointer.
+    ''' </summary>
+    <System.Runtime.InteropServices.DllImport("user32.dll", EntryPoint:="SendMessage", CharSet:=System.Runtime.InteropServices.CharSet.Auto)> _
+    Private Shared Function SendMessage(ByVal hWnd As System.IntPtr, ByVal msg As Integer, ByVal wParam As Integer, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPWStr)> ByVal lParam As String) As Integer
+    End Function
+    ''' <summary>
+    ''' SHCNE_ASSOCCHANGED tells the shell that a file type association has changed, so Explorer
+    ''' refreshes its icons and handlers. With this event both item arguments are passed as zero.
+    ''' </summary>
+    Private Const SHCNE_ASSOCCHANGED As Integer = &H8000000
+    Private Const SHCNF_IDLIST As Integer = 0
+    Dim UACIsEnabled As Boolean
+    Dim RunAsAdmin As Boolean
+
+    Dim IsAvailable As Boolean
+    Dim IsAvailableVersion As String
+    Dim IsAvailableVersionInfo As String
+    Dim ErrorAvailable As Boolean = False
+End Class
