@@ -524,7 +524,7 @@ Partial Public Class Par2MultiChecker
         Dim exist = My.Computer.FileSystem.DirectoryExists(Par2HashFiles)
         If exist Then
             Dim response As MsgBoxResult
-            response = MsgBox("Delete Par2MultiChecker hash folder? - Size " & Classes.DiskSpace.GetFolderSize(Par2HashFiles), MsgBoxStyle.YesNo, "Delete Confirmation")
+            response = MsgBox("Delete Par2MultiChecker hash folder? - Size " & GetFolderSize(Par2HashFiles), MsgBoxStyle.YesNo, "Delete Confirmation")
             If response = MsgBoxResult.Yes Then
                 My.Computer.FileSystem.DeleteDirectory(Par2HashFiles, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
             End If

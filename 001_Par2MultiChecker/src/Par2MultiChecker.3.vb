@@ -17,7 +17,7 @@ Partial Public Class Par2MultiChecker
 
                 ' Any rebuild of the .dll changes its SHA-512 digest, so this expected value must
                 ' be replaced with the new digest or every start fails here.
-                If Checksum <> "02b3e4d452c7dcb998c3eb5a977dab7f667dc7022a3dd57fc20fab57cd48ec9552f3aca27a0782a59475fa32c298275abd1dfd427f216244efd33782a7a5b553" Then
+                If Checksum <> "9266ddc66174325ab70ace651474e9841c139fbd422d652e80322b89f75f46973495e42ca9e41208a86a0d97cbf2691a2160db8b9c2a198acd44477c23a6a7fd" Then
                     ListBoxLogger.Items.Add("Failed to start Par2MultiChecker!")
                     MsgBox("Failed to start Par2MultiChecker!" & vbCrLf & "Please try to Re-install Par2MultiChecker", MsgBoxStyle.Critical, "Fatal Error!")
                     ' End stops the process at once after Close, so no later startup code runs
