@@ -288,6 +288,9 @@ Verify()
 
                                  ' An empty X, Y, Width or Height fails to convert, so that line
                                  ' is skipped and the designer location or size stays.
+                                 ' Mono centres a CenterScreen form after Load, so a restored
+                                 ' location is placed by hand.
+                                 If X <> "" AndAlso Y <> "" Then Me.StartPosition = FormStartPosition.Manual
                                  Me.Location = New System.Drawing.Size(X, Y)
                                  Me.Size = New System.Drawing.Size(Width, Height)
 

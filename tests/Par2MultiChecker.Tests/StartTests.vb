@@ -4,15 +4,12 @@ Public Class StartTests
 
     <Fact>
     Public Sub StartOpensTheMainWindowAsTheLimitedVersion()
-        Dim config As String = Path.Combine(Path.GetTempPath(), "p2mc-start-" & Guid.NewGuid().ToString("N"))
-        Dim p As Process = Program.Start(config)
-        Try
-            Assert.NotEqual("", Program.WaitForWindow("Par2MultiChecker - Ultimate Edition - Limited Version!"))
-            Assert.False(p.HasExited)
-            Assert.True(Directory.Exists(Path.Combine(config, "Par2MultiChecker")))
-        Finally
-            Program.Stop(p)
-        End Try
+        Using app As New Gui()
+            app.Start()
+            Assert.NotEqual("", app.MainWindow)
+            Assert.False(app.Process.HasExited)
+            Assert.True(Directory.Exists(Path.Combine(app.Config, "Par2MultiChecker")))
+        End Using
     End Sub
 
 End Class
