@@ -30,7 +30,7 @@ Partial Public Class Par2MultiChecker
             ' FindString is a case-insensitive prefix match. The key "C:\dl\movie" plus "."
             ' therefore matches any queued "C:\dl\movie.*" entry, such as movie.par2 or
             ' movie.vol01+02.par2, but not "C:\dl\movie2.par2".
-            Dim index As Integer = ListBoxPar2Draged.FindString(searchString + ".") ' search for file name + "." like (movie.par2 or movie.vol01+02.par2 or movie.part01.rar)
+            Dim index As Integer = ListBoxPar2Draged.FindString(searchString.Replace("\"c, Path.DirectorySeparatorChar) + ".") ' search for file name + "." like (movie.par2 or movie.vol01+02.par2 or movie.part01.rar)
             If index <> -1 Then
                 found = True
             Else

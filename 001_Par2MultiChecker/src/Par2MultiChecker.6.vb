@@ -26,6 +26,9 @@ Partial Public Class Par2MultiChecker
     Private Sub SFV_MD5_OnOutputDataReceived(
     ByVal sender As Object, ByVal e As System.Diagnostics.DataReceivedEventArgs)
 
+        ' Mono is not safe for a control changed on another thread while the form paints, so
+        ' each line is handled on the form's thread.
+        If InvokeRequired Then Invoke(New DataReceivedEventHandler(AddressOf SFV_MD5_OnOutputDataReceived), sender, e) : Return
         Try
 
             ' Null or empty lines and lines arriving after an abort are ignored.

@@ -85,7 +85,8 @@ Label_Status.Text = "( ... / ... )"
 Par2ListView_TotalItemCount = Par2ListView.Items.Count
 Par2ListView.Items(Par2ItemsNumber).SubItems(1).Text = "Checking ( 0% )"
 Par2ListView.Items(Par2ItemsNumber).ForeColor = Color.BlueViolet
-Par2ListView.Items(Par2ItemsNumber).EnsureVisible()
+' Scrolling waits on the window system, which under Mono only the form's thread may do.
+Par2ListView.Invoke(New MethodInvoker(AddressOf Par2ListView.Items(Par2ItemsNumber).EnsureVisible))
 ProgressBar_Progress.Value = 0
 SetProgressBarTask(Me.Handle, WinTaskbar.Controls.ThumbnailProgressState.Normal)
 Par2ListView.Items(Par2ItemsNumber).ImageIndex = 24
@@ -118,7 +119,7 @@ If Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text.ToLower.EndsWith(".par2"
 If Use2Process = False AndAlso VerifyOnly = False Then
 Dim par2VerifyProcess As New Process
 par2VerifyProcess.StartInfo.FileName = My.Application.Info.DirectoryPath & "\par2multi.exe"
-par2VerifyProcess.StartInfo.Arguments = "r " & VerificationLevel & " /vd""" & Par2HashFiles & strHexString & """ /vs7 /uo """ & Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text & """"
+par2VerifyProcess.StartInfo.Arguments = "r " & VerificationLevel & " /vd""" & (Par2HashFiles & strHexString).TrimEnd("\"c) & """ /vs7 /uo """ & Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text & """"
 par2VerifyProcess.StartInfo.WorkingDirectory = My.Application.Info.DirectoryPath
 par2VerifyProcess.StartInfo.RedirectStandardOutput = True
 par2VerifyProcess.StartInfo.UseShellExecute = False
@@ -132,7 +133,7 @@ par2VerifyProcess.WaitForExit()
 ElseIf Use2Process = True AndAlso VerifyOnly = False Then
 Dim par2VerifyProcess As New Process
 par2VerifyProcess.StartInfo.FileName = My.Application.Info.DirectoryPath & "\par2multi.exe"
-par2VerifyProcess.StartInfo.Arguments = "v " & VerificationLevel & " /uo /vs7 /vd""" & Par2HashFiles & strHexString & """ """ & Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text & """"
+par2VerifyProcess.StartInfo.Arguments = "v " & VerificationLevel & " /uo /vs7 /vd""" & (Par2HashFiles & strHexString).TrimEnd("\"c) & """ """ & Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text & """"
 par2VerifyProcess.StartInfo.WorkingDirectory = My.Application.Info.DirectoryPath
 par2VerifyProcess.StartInfo.RedirectStandardOutput = True
 par2VerifyProcess.StartInfo.UseShellExecute = False
@@ -154,7 +155,7 @@ IsMarquee = True
 ProgressBar_Progress.BeginInvoke(New InvokeDelegate(AddressOf ProgressBar_InvokeMethod))
 Dim par2RepairProcess As New Process
 par2RepairProcess.StartInfo.FileName = My.Application.Info.DirectoryPath & "\par2multi.exe"
-par2RepairProcess.StartInfo.Arguments = "r " & VerificationLevel & " /uo /vs7 /vd""" & Par2HashFiles & strHexString & """ """ & Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text & """"
+par2RepairProcess.StartInfo.Arguments = "r " & VerificationLevel & " /uo /vs7 /vd""" & (Par2HashFiles & strHexString).TrimEnd("\"c) & """ """ & Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text & """"
 par2RepairProcess.StartInfo.WorkingDirectory = My.Application.Info.DirectoryPath
 par2RepairProcess.StartInfo.RedirectStandardOutput = True
 par2RepairProcess.StartInfo.UseShellExecute = False
@@ -168,7 +169,7 @@ End If
 ElseIf VerifyOnly = True Then
 Dim par2VerifyProcess As New Process
 par2VerifyProcess.StartInfo.FileName = My.Application.Info.DirectoryPath & "\par2multi.exe"
-par2VerifyProcess.StartInfo.Arguments = "v " & VerificationLevel & " /uo /vs7 /vd""" & Par2HashFiles & strHexString & """ """ & Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text & """"
+par2VerifyProcess.StartInfo.Arguments = "v " & VerificationLevel & " /uo /vs7 /vd""" & (Par2HashFiles & strHexString).TrimEnd("\"c) & """ """ & Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text & """"
 par2VerifyProcess.StartInfo.WorkingDirectory = My.Application.Info.DirectoryPath
 par2VerifyProcess.StartInfo.RedirectStandardOutput = True
 par2VerifyProcess.StartInfo.UseShellExecute = False
@@ -183,7 +184,7 @@ Else
 
 Dim SFV_MD5_Process As New Process
 SFV_MD5_Process.StartInfo.FileName = My.Application.Info.DirectoryPath & "\sfv_md5_verifier.exe"
-SFV_MD5_Process.StartInfo.Arguments = "v /vs7 /u /vd""" & Par2HashFiles & strHexString & """ """ & Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text & """"
+SFV_MD5_Process.StartInfo.Arguments = "v /vs7 /u /vd""" & (Par2HashFiles & strHexString).TrimEnd("\"c) & """ """ & Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text & """"
 SFV_MD5_Process.StartInfo.WorkingDirectory = My.Application.Info.DirectoryPath
 SFV_MD5_Process.StartInfo.RedirectStandardOutput = True
 SFV_MD5_Process.StartInfo.UseShellExecute = False
@@ -266,7 +267,7 @@ TextBox_Results.Text = String.Format("Completed: {0} - Repaired: {1} - Extracted
 ' Keeps the node's icon unchanged when it is selected.
 Par2TreeView.Nodes(Par2ItemsNumber).SelectedImageIndex = Par2TreeView.Nodes(Par2ItemsNumber).ImageIndex
 If MainCollapseDetails = True Then
-Par2TreeView.Nodes(Par2ItemsNumber).Collapse()
+Par2TreeView.Invoke(New MethodInvoker(AddressOf Par2TreeView.Nodes(Par2ItemsNumber).Collapse))
 End If
 Par2ItemsNumber = Par2ItemsNumber + 1
 ' After the increment, the label shows the number of items finished rather than the 1-based

@@ -23,6 +23,9 @@ Partial Public Class Par2MultiChecker
     ''' that ends the stream are skipped. Once eDataIsAborted is set, no later line is processed.
     ''' </summary>
     Private Sub Par2OnOutputDataReceived(ByVal sender As Object, ByVal e As DataReceivedEventArgs)
+        ' Mono is not safe for a control changed on another thread while the form paints, so
+        ' each line is handled on the form's thread.
+        If InvokeRequired Then Invoke(New DataReceivedEventHandler(AddressOf Par2OnOutputDataReceived), sender, e) : Return
         Try
             If Not String.IsNullOrEmpty(e.Data) AndAlso Not eDataIsAborted Then
 
@@ -235,6 +238,9 @@ Partial Public Class Par2MultiChecker
     Private Sub Par2OnOutputDataReceivedPar2ProcessRepair(ByVal sender As Object, ByVal e As DataReceivedEventArgs)
         Dim oldLabelStatus As String
         Dim oldParItemText As String
+        ' Mono is not safe for a control changed on another thread while the form paints, so
+        ' each line is handled on the form's thread.
+        If InvokeRequired Then Invoke(New DataReceivedEventHandler(AddressOf Par2OnOutputDataReceivedPar2ProcessRepair), sender, e) : Return
         Try
             If Not String.IsNullOrEmpty(e.Data) AndAlso Not eDataIsAborted Then
                 eData = EncodeDefaultStringToUTF8(e.Data)

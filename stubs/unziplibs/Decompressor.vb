@@ -58,11 +58,11 @@ Public Class Decompressor
         End Try
     End Sub
 
-    Private Function Open() As RarArchive
-        Return RarArchive.Open(RARHeader.ArcName, New ReaderOptions With {.Password = password})
+    Private Function Open() As IRarArchive
+        Return RarArchive.OpenArchive(RARHeader.ArcName, New ReaderOptions With {.Password = password})
     End Function
 
-    Private Shared Function TestPassword(ByVal archive As RarArchive) As Boolean
+    Private Shared Function TestPassword(ByVal archive As IRarArchive) As Boolean
         Try
             For Each entry In archive.Entries
                 If Not entry.IsDirectory Then

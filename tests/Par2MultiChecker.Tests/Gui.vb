@@ -19,6 +19,7 @@ Public NotInheritable Class Gui
     Public ReadOnly Config As String = Path.Combine(Root, "config")
     Public ReadOnly Registry As String = Path.Combine(Root, "registry")
     Public ReadOnly Data As String = Path.Combine(Root, "data")
+    Public ReadOnly Home As String = Path.Combine(Root, "home")
     Public AppFolder As String = BinFolder
     Public Process As Process
     Public MainWindow As String
@@ -26,6 +27,7 @@ Public NotInheritable Class Gui
     Public Sub New()
         Directory.CreateDirectory(Path.Combine(Config, "Par2MultiChecker"))
         Directory.CreateDirectory(Data)
+        Directory.CreateDirectory(Home)
     End Sub
 
     ''' <summary>The per-user settings file.</summary>
@@ -46,15 +48,21 @@ Public NotInheritable Class Gui
 
     ''' <summary>Starts the program with the arguments and waits for its main window.</summary>
     Public Function Start(ParamArray args As String()) As Process
+        Process = Launch(args)
+        MainWindow = WaitFor(Title)
+        Return Process
+    End Function
+
+    ''' <summary>Starts the program as a user does, with this session's settings, registry and home folder.</summary>
+    Public Function Launch(ParamArray args As String()) As Process
         Dim info As New ProcessStartInfo("mono", Quote(Path.Combine(AppFolder, "Par2MultiChecker.exe")) & " " & String.Join(" ", args.Select(AddressOf Quote)))
         info.UseShellExecute = False
         info.WorkingDirectory = AppFolder
         info.EnvironmentVariables("MONO_IOMAP") = "all"
         info.EnvironmentVariables("XDG_CONFIG_HOME") = Config
         info.EnvironmentVariables("MONO_REGISTRY_PATH") = Registry
-        Process = Diagnostics.Process.Start(info)
-        MainWindow = WaitFor(Title)
-        Return Process
+        info.EnvironmentVariables("HOME") = Home
+        Return Diagnostics.Process.Start(info)
     End Function
 
     Private Shared Function Quote(ByVal text As String) As String
@@ -82,7 +90,7 @@ Public NotInheritable Class Gui
     End Function
 
     Public Shared Function Find(ByVal pattern As String) As String
-        Return Xdotool("search --onlyvisible --name " & Quote(pattern)).Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries).FirstOrDefault()
+        Return If(Xdotool("search --onlyvisible --name " & Quote(pattern)).Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries).FirstOrDefault(), "")
     End Function
 
     Public Shared Function Xdotool(ByVal arguments As String) As String
@@ -108,8 +116,26 @@ Public NotInheritable Class Gui
     ''' scales forms to its fonts, so the point is scaled as the window was.
     ''' </summary>
     Public Shared Sub ClickScaled(ByVal pattern As String, ByVal designWidth As Integer, ByVal designHeight As Integer, ByVal x As Double, ByVal y As Double)
-        Dim size As Match = Regex.Match(Xdotool("getwindowgeometry " & WaitFor(pattern, 20)), "Geometry: (\d+)x(\d+)")
-        Click(pattern, CInt(x * CInt(size.Groups(1).Value) / designWidth), CInt(y * CInt(size.Groups(2).Value) / designHeight))
+        Dim size As Match = Geometry(pattern)
+        Click(pattern, CInt(x * CInt(size.Groups(3).Value) / designWidth), CInt(y * CInt(size.Groups(4).Value) / designHeight))
+    End Sub
+
+    ''' <summary>The window's screen position and size (groups 1 to 4), from xwininfo: xdotool misplaces Mono's nested windows.</summary>
+    Public Shared Function Geometry(ByVal pattern As String) As Match
+        Dim info As New ProcessStartInfo("xwininfo", "-id " & WaitFor(pattern, 20)) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using p As Process = Diagnostics.Process.Start(info)
+            Dim output As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return Regex.Match(output, "Absolute upper-left X:\s+(\d+).*Absolute upper-left Y:\s+(\d+).*Width:\s+(\d+).*Height:\s+(\d+)", RegexOptions.Singleline)
+        End Using
+    End Function
+
+    ''' <summary>Clicks the screen point at the given offset from the bottom left corner of the window.</summary>
+    Public Shared Sub ClickBelow(ByVal pattern As String, ByVal dx As Integer, ByVal dy As Integer)
+        Dim g As Match = Geometry(pattern)
+        Threading.Thread.Sleep(1000)
+        Xdotool(String.Format("mousemove {0} {1} click 1", CInt(g.Groups(1).Value) + dx, CInt(g.Groups(2).Value) + CInt(g.Groups(4).Value) + dy))
+        Threading.Thread.Sleep(700)
     End Sub
 
     ''' <summary>Waits until the condition holds; Mono writes its registry and some files a few seconds late.</summary>
@@ -122,8 +148,11 @@ Public NotInheritable Class Gui
         Return True
     End Function
 
+    ''' <summary>Gives the window the keyboard focus and types the keys to it.</summary>
     Public Shared Sub Keys(ByVal pattern As String, ByVal keys As String)
-        Xdotool("key --window " & WaitFor(pattern, 20) & " " & keys)
+        Dim window As String = WaitFor(pattern, 20)
+        Xdotool("windowfocus " & window)
+        Xdotool("key --window " & window & " " & keys)
         Threading.Thread.Sleep(500)
     End Sub
 

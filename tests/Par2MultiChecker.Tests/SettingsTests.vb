@@ -37,13 +37,13 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub OkWithAnEmptyRequiredPathShowsTheErrorAndStaysOpen()
+    Public Sub OkWithAutoExtractionButNoExtractionPathShowsTheErrorAndStaysOpen()
         Using app As New Gui()
-            WriteIni(app.Ini, "[FolderMoveSettings]" & vbLf & "CheckBox_FolderSettings_Move=True" & vbLf & "TextBox_FolderSettings_MovePath=" & vbLf)
+            WriteIni(app.Ini, "[RARExtractionSettings]" & vbLf & "CheckBox_RARExtraction_AutoExtract=True" & vbLf & "TextBox_RARExtraction_Contains=S##E##" & vbLf)
             app.Start()
             app.OpenSettings()
             Gui.Click("^OK$")
-            Assert.NotEqual("", Gui.WaitFor("^Move folder path field is Empty!$", 10))
+            Assert.NotEqual("", Gui.WaitFor("^Extraction path is not checked!$", 10))
             Assert.NotEqual("", Gui.Find("^Settings$"))
         End Using
     End Sub
