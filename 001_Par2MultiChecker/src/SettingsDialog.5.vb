@@ -90,7 +90,7 @@ Partial Public Class SettingsDialog
 
     Private Sub Button_RegisterShell_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_RegisterShell.Click
         ' Prevent registration if the file does not exist.
-        If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\shellextension.exe") Then
+        If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\ShellExtension.exe") Then
             ' The executable path is wrapped in quotes so a path with spaces stays one argument,
             ' e.g. par2multichecker "C:\Program Files\App\App.exe" Register.
             StartProcess(My.Application.Info.DirectoryPath & "\ShellExtension.exe", "par2multichecker " & """" & Application.ExecutablePath & """ Register", My.Application.Info.DirectoryPath, False)

@@ -55,7 +55,12 @@ Public NotInheritable Class Gui
 
     ''' <summary>Starts the program as a user does, with this session's settings, registry and home folder.</summary>
     Public Function Launch(ParamArray args As String()) As Process
-        Dim info As New ProcessStartInfo("mono", Quote(Path.Combine(AppFolder, "Par2MultiChecker.exe")) & " " & String.Join(" ", args.Select(AddressOf Quote)))
+        Return LaunchProgram("Par2MultiChecker.exe", args)
+    End Function
+
+    ''' <summary>Starts a program of the program's folder from that folder.</summary>
+    Public Function LaunchProgram(ByVal program As String, ParamArray args As String()) As Process
+        Dim info As New ProcessStartInfo("mono", Quote(Path.Combine(AppFolder, program)) & " " & String.Join(" ", args.Select(AddressOf Quote)))
         info.UseShellExecute = False
         info.WorkingDirectory = AppFolder
         info.EnvironmentVariables("MONO_IOMAP") = "all"

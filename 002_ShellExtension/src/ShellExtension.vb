@@ -1,0 +1,3 @@
+Public Class ShellExtension
+
+End Class
