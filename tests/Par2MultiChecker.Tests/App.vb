@@ -23,6 +23,9 @@ Public NotInheritable Class App
     Public Sub New()
         Directory.CreateDirectory(Data)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Data)
+        ' Host programs the form starts (Explorer) are the stand-ins in stubs/host; they write their records into HOME.
+        Environment.SetEnvironmentVariable("HOME", Data)
+        Environment.SetEnvironmentVariable("PATH", Path.Combine(Gui.BinFolder, "..", "stubs", "host") & ":" & Environment.GetEnvironmentVariable("PATH"))
         Global.Par2MultiChecker.My.MyProject.Forms.Par2MultiChecker = Nothing
         Global.Par2MultiChecker.My.MyProject.Forms.SettingsDialog = Nothing
         Form = Global.Par2MultiChecker.My.MyProject.Forms.Par2MultiChecker

@@ -67,6 +67,7 @@ Public NotInheritable Class Gui
         info.EnvironmentVariables("XDG_CONFIG_HOME") = Config
         info.EnvironmentVariables("MONO_REGISTRY_PATH") = Registry
         info.EnvironmentVariables("HOME") = Home
+        info.EnvironmentVariables("PATH") = Path.Combine(BinFolder, "..", "stubs", "host") & ":" & Environment.GetEnvironmentVariable("PATH")
         Return Diagnostics.Process.Start(info)
     End Function
 
