@@ -416,7 +416,7 @@ Verify()
             Dim stream As Stream
             Dim temp   As String
 
-                stream = wc.OpenRead("https://updates.example/config/pagetemplates/version/version.txt")
+                stream = wc.OpenRead(My.Settings.UpdateServer & "version.txt")
             reader     = New StreamReader(stream)
             temp       = reader.ReadToEnd()
 
@@ -429,7 +429,7 @@ Verify()
             Else
 
             ' The release notes are only fetched when the versions differ.
-            stream = wc.OpenRead("https://updates.example/config/pagetemplates/version/versioninfo.txt")
+            stream = wc.OpenRead(My.Settings.UpdateServer & "versioninfo.txt")
             reader = New StreamReader(stream)
             temp = reader.ReadToEnd()
 

@@ -243,7 +243,7 @@ Partial Public Class SettingsDialog
 
             Dim ReadHTML As String
 
-            stream = mywebclient.OpenRead("https://downloads.example/config/pagetemplates/version/version.txt")
+            stream = mywebclient.OpenRead(My.Settings.DownloadServer & "version.txt")
             sr = New StreamReader(stream)
             ReadHTML = sr.ReadToEnd()
             ' Stored before the comparison, so the raw reply as received is what appears in the
@@ -254,7 +254,7 @@ Partial Public Class SettingsDialog
             If ReadHTML = "2.21" Then
                 IsAvailable = False
             Else
-                stream = mywebclient.OpenRead("https://downloads.example/config/pagetemplates/version/versioninfo.txt")
+                stream = mywebclient.OpenRead(My.Settings.DownloadServer & "versioninfo.txt")
                 sr = New StreamReader(stream)
                 ReadHTML = sr.ReadToEnd()
 

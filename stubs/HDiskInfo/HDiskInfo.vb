@@ -19,10 +19,9 @@ Public Class HDiskInfo
         Return Drives().Count
     End Function
 
-    ''' <summary>The mount point of the drive, ending with a separator as a drive letter does.</summary>
+    ''' <summary>The drive's mount point, then its device in brackets, e.g. "/ (/dev/vda)".</summary>
     Public Shared Function GetDriveLetter(ByVal drive As Byte) As String
-        Dim mount As String = Drives()(drive)(1)
-        Return If(mount.EndsWith("/"), mount, mount & "/")
+        Return Drives()(drive)(1) & " (" & Drives()(drive)(0) & ")"
     End Function
 
     ''' <summary>The serial the kernel reports for the drive's disk, or "" when it reports none.</summary>

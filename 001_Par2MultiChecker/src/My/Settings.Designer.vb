@@ -43,6 +43,30 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://updates.example/config/pagetemplates/version/")> _
+        Public Property UpdateServer() As String
+            Get
+                Return CType(Me("UpdateServer"), String)
+            End Get
+            Set(value As String)
+                Me("UpdateServer") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://downloads.example/config/pagetemplates/version/")> _
+        Public Property DownloadServer() As String
+            Get
+                Return CType(Me("DownloadServer"), String)
+            End Get
+            Set(value As String)
+                Me("DownloadServer") = value
+            End Set
+        End Property
     End Class
 End Namespace
 
