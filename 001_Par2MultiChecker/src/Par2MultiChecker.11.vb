@@ -259,8 +259,6 @@ Partial Public Class Par2MultiChecker
                 If ListBoxArchives.Items.Count() <= 1 Then
 
                     ' This folder scan runs only when ListBoxArchives holds at most one entry.
-                    ' When it is skipped, no log entry is written for this step, even if list
-                    ' entries were deleted above.
                     Label_Status.Text = "Searching for Splitted files..."
 
                     Dim NewCleanedName As String = Path.GetFileNameWithoutExtension(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text).ToLower
@@ -298,12 +296,13 @@ Partial Public Class Par2MultiChecker
                     Catch ex As Exception
                     End Try
 
-                    If DeletingFilesCount > 0 Then
-                        DeletingInfo = "Deleted Splitted files"
-                        Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewDeletingInfo))
-
-                    End If
                 End If 'End Of Multi Volume Files
+
+                If DeletingFilesCount > 0 Then
+                    DeletingInfo = "Deleted Splitted files"
+                    Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewDeletingInfo))
+
+                End If
             End If
         End If
 

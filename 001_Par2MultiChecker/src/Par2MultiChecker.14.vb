@@ -439,8 +439,7 @@ Partial Public Class Par2MultiChecker
                 Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewExtractingDone))
 
                 If DeleteZip = True Then
-                    ' DeleteZipFiles runs on the form's thread through Invoke. It still needs
-                    ' DeleteRar or DeleteAllFiles to remove anything.
+                    ' DeleteZipFiles runs on the form's thread through Invoke.
                     Dim DeleteZip As MethodInvoker = AddressOf DeleteZipFiles
                     Me.Invoke(DeleteZip)
                 End If
@@ -675,7 +674,7 @@ Partial Public Class Par2MultiChecker
 
             DeletingFilesCount = 0
 
-            If DeleteRar = True Or DeleteAllFiles = True Then
+            If DeleteZip = True Or DeleteAllFiles = True Then
                 Label_Status.Text = "Searching for Zip files..."
 
                 For i = 0 To ListBoxArchives.Items.Count - 1

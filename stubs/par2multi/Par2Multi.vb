@@ -22,6 +22,7 @@ Module Par2Multi
         Public Found As Long
         Public Total As Long
         Public Pieces As New List(Of String) ' Found / Misnamed lines of other files holding its blocks
+        Public Extra As New List(Of String) ' the same files as additional-file lines: "<n> <blocks> : "name""
     End Class
 
     Private Out As StreamWriter
@@ -169,6 +170,7 @@ Module Par2Multi
         m = Regex.Match(s, "^File: ""(.+)"" - found (\d+) of (\d+) data blocks from ""(.+)""\.$")
         If m.Success Then
             GetTarget(m.Groups(4).Value).Pieces.Add(DataLine(GetTarget(m.Groups(4).Value).Index, CLng(m.Groups(2).Value), CLng(m.Groups(3).Value), "Found", m.Groups(1).Value))
+            GetTarget(m.Groups(4).Value).Extra.Add(String.Format(" {0,4} {1,7} : ""{2}""", GetTarget(m.Groups(4).Value).Index, m.Groups(2).Value, m.Groups(1).Value))
             Return
         End If
         m = Regex.Match(s, "^File: ""(.+)"" - is a match for ""(.+)""\.$")
@@ -176,6 +178,7 @@ Module Par2Multi
             Dim t = GetTarget(m.Groups(2).Value)
             Dim total As Long = BlocksOf(m.Groups(2).Value)
             t.Pieces.Add(DataLine(t.Index, total, total, "Misnamed", m.Groups(1).Value))
+            t.Extra.Add(String.Format(" {0,4} {1,7} : ""{2}""", t.Index, total, m.Groups(1).Value))
             Return
         End If
 
@@ -240,11 +243,18 @@ Module Par2Multi
         For Each t In Targets
             Out.WriteLine(DataLine(t.Index, t.Found, t.Total, t.Status, t.Name))
             ' Pieces are only listed under a missing file; blocks found in other files for a file
-            ' that is present (a backup copy, say) are not split pieces.
+            ' that is present (a backup copy, say) are not split pieces but additional files.
             If t.Status = "Missing" Then
                 For Each l In t.Pieces : Out.WriteLine(l) : Next
             End If
         Next
+        ' Other files holding blocks of a file that is there are listed as additional files, after
+        ' a line saying how many there are.
+        Dim extra As List(Of String) = Targets.Where(Function(x) x.Status <> "Missing").SelectMany(Function(x) x.Extra).ToList()
+        If extra.Count > 0 Then
+            Out.WriteLine("Found " & extra.Count & " additional file : ")
+            For Each l In extra : Out.WriteLine(l) : Next
+        End If
     End Sub
 
     ' par2 prints no block count for a complete or missing file, so it is worked out from the
