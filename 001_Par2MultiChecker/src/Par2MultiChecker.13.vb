@@ -112,8 +112,9 @@ Partial Public Class Par2MultiChecker
         Label_Scanning.Text = String.Format("( Overall Completed files  {0} / {1} )", Done_Completed, Par2ListView.Items.Count)
         Label_Status.Text = ("( " & Val(eDataSliceProgressPluser) & " / " & Val(eDataInputSliceCount) & " )")
         ToolButton_PauseResume.Image = My.Resources.pause
-        ' InProgress reads this flag and cancels a running extraction.
+        ' InProgress reads this flag and cancels a running extraction, which must not stay paused.
         OperationSkipped = True
+        ExtractionsPaused = False
 
     End Sub
 

@@ -361,9 +361,9 @@ Partial Public Class Par2MultiChecker
                 Dim SmartOperationErrors As Regex = New Regex("Missing|Broken|Damaged", RegexOptions.IgnoreCase)
 
                 ' Only entries ending in a RAR volume extension count. One of them containing
-                ' "Missing - " or "Broken - " blocks extraction of the whole set.
+                ' "Missing : " or "Broken : " blocks extraction of the whole set.
                 If Regex.IsMatch(ListBoxArchivesSmartExtractions.Items(i).ToString, "(\.r\d+)$|(\.rar)$|(\.s\d\d)$|(\.t\d\d)$", RegexOptions.IgnoreCase) Then
-                    If ListBoxArchivesSmartExtractions.Items(i).ToString.Contains("Missing - ") Or ListBoxArchivesSmartExtractions.Items(i).ToString.Contains("Broken - ") Then
+                    If ListBoxArchivesSmartExtractions.Items(i).ToString.Contains("Missing : ") Or ListBoxArchivesSmartExtractions.Items(i).ToString.Contains("Broken : ") Then
                         SmartOperationIsOK = False
                     End If
                 End If
@@ -439,7 +439,8 @@ Partial Public Class Par2MultiChecker
                 Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewExtractingDone))
 
                 If DeleteZip = True Then
-                    ' DeleteZipFiles runs on the form's thread through Invoke.
+                    ' DeleteZipFiles runs on the form's thread through Invoke. It still needs
+                    ' DeleteRar or DeleteAllFiles to remove anything.
                     Dim DeleteZip As MethodInvoker = AddressOf DeleteZipFiles
                     Me.Invoke(DeleteZip)
                 End If
@@ -477,12 +478,11 @@ Partial Public Class Par2MultiChecker
 
 
             ' With same location and column 2 "D:\dl\Show\set.par2", appending the folder gives
-            ' "D:\dl\Show\Show\". Appending the archive name gives "D:\dl\Show\set\", taken from
-            ' that file's name rather than the zip's.
+            ' "D:\dl\Show\Show\". Appending the archive name gives "D:\dl\Show\a\" for "a.zip".
             If ZIPAppendFoldername = True Then
                 Destination = Destination + Path.GetFileName(Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text)) + "\"
             ElseIf ZIPAppendArchiveName = True Then
-                Destination = Destination + Path.GetFileNameWithoutExtension(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text) + "\"
+                Destination = Destination + Path.GetFileNameWithoutExtension(zips) + "\"
 
             ElseIf ZIPJustAsIs = True Then
                 Destination = Destination
@@ -674,7 +674,7 @@ Partial Public Class Par2MultiChecker
 
             DeletingFilesCount = 0
 
-            If DeleteZip = True Or DeleteAllFiles = True Then
+            If DeleteRar = True Or DeleteAllFiles = True Then
                 Label_Status.Text = "Searching for Zip files..."
 
                 For i = 0 To ListBoxArchives.Items.Count - 1
@@ -745,7 +745,7 @@ Partial Public Class Par2MultiChecker
                 ' Same rule as the RAR check, but only for entries ending in ".zip".
                 If Regex.IsMatch(ListBoxArchivesSmartExtractions.Items(i).ToString, "(\.zip)$", RegexOptions.IgnoreCase) Then
 
-                    If ListBoxArchivesSmartExtractions.Items(i).ToString.Contains("Missing - ") Or ListBoxArchivesSmartExtractions.Items(i).ToString.Contains("Broken - ") Then
+                    If ListBoxArchivesSmartExtractions.Items(i).ToString.Contains("Missing : ") Or ListBoxArchivesSmartExtractions.Items(i).ToString.Contains("Broken : ") Then
                         ZIPSmartOperationIsOK = False
                     End If
                 End If

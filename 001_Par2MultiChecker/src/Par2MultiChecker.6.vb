@@ -325,6 +325,7 @@ NextCodeLineSkipping:
     Friend Sub ClearAllControls()
         OperationSkipped = False
         ListBoxArchives.Items.Clear()
+        ListBoxArchivesSmartExtractions.Items.Clear()
         ListBoxPar2.Items.Clear()
         ListBoxPar2Vol.Items.Clear()
         ListBoxSplitted.Items.Clear()
@@ -438,9 +439,9 @@ NextCodeLineSkipping:
             Dim FolderName As String = Path.GetDirectoryName(SplittedFile)
             Dim FilesCollection As System.Collections.ObjectModel.ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetFiles(FolderName, FileIO.SearchOption.SearchTopLevelOnly, "*.*")
 
-            For Each fname As String In FilesCollection
+            For Each fname As String In FilesCollection.OrderBy(Function(n) n, StringComparer.OrdinalIgnoreCase)
                 ' Parts are top-level files with the same base name, ignoring case, and a numeric
-                ' extension; they are joined in the order listed here.
+                ' extension; they are joined in name order, which GetFiles does not give everywhere.
                 If Path.GetFileNameWithoutExtension(fname).ToLower = Path.GetFileNameWithoutExtension(f).ToLower Then
                     If Regex.IsMatch(fname, "(\.\d+)$", RegexOptions.IgnoreCase) Then
                         joinList.Items.Add(fname)
@@ -466,9 +467,8 @@ NextCodeLineSkipping:
                     Else
                         Dim i4Auto As Integer
 
-                        ' Any split set whose name contains one of the strings lets every set
-                        ' through, because all names are scanned, not only the current one.
-                        For i4Auto = 0 To splitedFilesList.Items.Count - 1
+                        ' Only the current split set's name is matched against the strings.
+                        For i4Auto = o6 To o6
                             Dim SplitedFilesname As String = Path.GetFileNameWithoutExtension(splitedFilesList.Items(i4Auto).ToString)
                             For Each AtoString As String In JoinSplitedFiles.AutoContains.Split("|"c)
                                 AtoString = AtoString.Trim
