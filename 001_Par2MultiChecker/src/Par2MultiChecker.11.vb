@@ -330,8 +330,6 @@ Partial Public Class Par2MultiChecker
             Dim CurrentPath As String = Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text
             Dim CurrentPathFolder As String = Path.GetDirectoryName(CurrentPath)
 
-            ' In forced mode the extension list is ignored. Every top-level file whose name
-            ' without extension equals the set name is deleted, whatever its extension.
             If ForceDeleteUnwanted = False Then
 
                 For Each foundFile As String In My.Computer.FileSystem.GetFiles( _
@@ -367,16 +365,15 @@ Partial Public Class Par2MultiChecker
 
                 For Each foundFile As String In My.Computer.FileSystem.GetFiles( _
                     CurrentPathFolder, FileIO.SearchOption.SearchTopLevelOnly, "*.*")
+                    Dim rgx As Regex = New Regex("\.(" + DeleteUnwantedExtentions + ")$", RegexOptions.IgnoreCase + RegexOptions.IgnorePatternWhitespace)
                     Try
                         If DeletePermanently = False Then
-                            Dim NewCleanedName As String = Path.GetFileNameWithoutExtension(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text).ToLower
-                            If Path.GetFileNameWithoutExtension(foundFile).ToLower = NewCleanedName Then
+                            If rgx.IsMatch(foundFile) Then
                                 My.Computer.FileSystem.DeleteFile(foundFile, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
                                 DeletingFilesCount = DeletingFilesCount + 1
                             End If
                         Else
-                            Dim NewCleanedName As String = Path.GetFileNameWithoutExtension(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text).ToLower
-                            If Path.GetFileNameWithoutExtension(foundFile).ToLower = NewCleanedName Then
+                            If rgx.IsMatch(foundFile) Then
                                 File.Delete(foundFile)
                                 DeletingFilesCount = DeletingFilesCount + 1
                             End If

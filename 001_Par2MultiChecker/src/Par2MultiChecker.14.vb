@@ -361,9 +361,9 @@ Partial Public Class Par2MultiChecker
                 Dim SmartOperationErrors As Regex = New Regex("Missing|Broken|Damaged", RegexOptions.IgnoreCase)
 
                 ' Only entries ending in a RAR volume extension count. One of them containing
-                ' "Missing : " or "Broken : " blocks extraction of the whole set.
+                ' "Missing : ", "Broken : " or "Damaged : " blocks extraction of the whole set.
                 If Regex.IsMatch(ListBoxArchivesSmartExtractions.Items(i).ToString, "(\.r\d+)$|(\.rar)$|(\.s\d\d)$|(\.t\d\d)$", RegexOptions.IgnoreCase) Then
-                    If ListBoxArchivesSmartExtractions.Items(i).ToString.Contains("Missing : ") Or ListBoxArchivesSmartExtractions.Items(i).ToString.Contains("Broken : ") Then
+                    If ListBoxArchivesSmartExtractions.Items(i).ToString.Contains("Missing : ") Or ListBoxArchivesSmartExtractions.Items(i).ToString.Contains("Broken : ") Or ListBoxArchivesSmartExtractions.Items(i).ToString.Contains("Damaged : ") Then
                         SmartOperationIsOK = False
                     End If
                 End If
@@ -439,8 +439,7 @@ Partial Public Class Par2MultiChecker
                 Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewExtractingDone))
 
                 If DeleteZip = True Then
-                    ' DeleteZipFiles runs on the form's thread through Invoke. It still needs
-                    ' DeleteRar or DeleteAllFiles to remove anything.
+                    ' DeleteZipFiles runs on the form's thread through Invoke.
                     Dim DeleteZip As MethodInvoker = AddressOf DeleteZipFiles
                     Me.Invoke(DeleteZip)
                 End If
@@ -674,7 +673,7 @@ Partial Public Class Par2MultiChecker
 
             DeletingFilesCount = 0
 
-            If DeleteRar = True Or DeleteAllFiles = True Then
+            If DeleteZip = True Or DeleteAllFiles = True Then
                 Label_Status.Text = "Searching for Zip files..."
 
                 For i = 0 To ListBoxArchives.Items.Count - 1
@@ -745,7 +744,7 @@ Partial Public Class Par2MultiChecker
                 ' Same rule as the RAR check, but only for entries ending in ".zip".
                 If Regex.IsMatch(ListBoxArchivesSmartExtractions.Items(i).ToString, "(\.zip)$", RegexOptions.IgnoreCase) Then
 
-                    If ListBoxArchivesSmartExtractions.Items(i).ToString.Contains("Missing : ") Or ListBoxArchivesSmartExtractions.Items(i).ToString.Contains("Broken : ") Then
+                    If ListBoxArchivesSmartExtractions.Items(i).ToString.Contains("Missing : ") Or ListBoxArchivesSmartExtractions.Items(i).ToString.Contains("Broken : ") Or ListBoxArchivesSmartExtractions.Items(i).ToString.Contains("Damaged : ") Then
                         ZIPSmartOperationIsOK = False
                     End If
                 End If

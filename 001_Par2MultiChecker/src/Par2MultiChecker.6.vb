@@ -534,9 +534,9 @@ NextCodeLineSkipping:
                         mergedfiles = newtargetfile
                     ElseIf JoinSplitedFiles.JoinOverwrite = JoinSplitedFiles.JoinMethod.Overwrite Then
                         If DeletePermanently = False Then
-                            System.IO.File.Delete(mergedfiles)
-                        Else
                             My.Computer.FileSystem.DeleteFile(mergedfiles, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
+                        Else
+                            System.IO.File.Delete(mergedfiles)
                         End If
                     End If
                 End If

@@ -88,6 +88,7 @@ Public Class CleanupTests
             WriteRar(Path.Combine(dir, "pack.rar"), "inrar.txt", Text.Encoding.ASCII.GetBytes("inside the rar"))
             Par2Create(dir, "set", "pack.zip", "pack.rar")
             File.WriteAllText(Path.Combine(dir, "set.nfo"), "info")
+            File.WriteAllText(Path.Combine(dir, "other.nfo"), "info")
             File.WriteAllText(Path.Combine(dir, "set.txt"), "text")
             Settings.CheckBox_Delete_PAR2VolFiles.Checked = True
             Settings.CheckBox_Delete_UnwantedExtensions.Checked = True
@@ -103,11 +104,31 @@ Public Class CleanupTests
             app.Queue(dir)
             app.Run()
             Assert.Equal("Extracting Complete.", app.Status(0))
-            Assert.Equal({"Deleted Zip files : 1", "Deleted RAR files : 1", "Deleted PAR2 Volume files : 2", "Deleted Unwanted files : 3"}, Lines(app, 0).Where(Function(l) l.StartsWith("Deleted")))
-            Assert.Equal({"inrar.txt", "inzip.txt"}, Names(dir))
+            Assert.Equal({"Deleted Zip files : 1", "Deleted RAR files : 1", "Deleted PAR2 Volume files : 2", "Deleted Unwanted files : 2"}, Lines(app, 0).Where(Function(l) l.StartsWith("Deleted")))
+            Assert.Equal({"inrar.txt", "inzip.txt", "set.par2", "set.txt"}, Names(dir))
             Assert.False(Directory.Exists(Path.Combine(app.Data, "Trash")))
         End Using
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", Nothing)
+    End Sub
+
+    <Fact>
+    Public Sub TheZipOptionAloneDeletesTheExtractedZip()
+        Using app As New App()
+            Dim dir As String = Directory.CreateDirectory(Path.Combine(app.Data, "zip")).FullName
+            Using zip As New Ionic.Zip.ZipFile()
+                zip.AddEntry("inzip.txt", "inside the zip")
+                zip.Save(Path.Combine(dir, "pack.zip"))
+            End Using
+            Par2Create(dir, "set", "pack.zip")
+            Settings.RadioButton_Zip_UnzipToSamePath.Checked = True
+            Settings.RadioButton_Zip_JustAsIs.Checked = True
+            Settings.CheckBox_Delete_ZIPFiles.Checked = True
+            Settings.CheckBox_Delete_Permanently.Checked = True
+            app.Queue(dir)
+            app.Run()
+            Assert.Contains("Deleted Zip files : 1", Lines(app, 0))
+            Assert.Equal({"inzip.txt"}, Names(dir).Where(Function(f) Not f.EndsWith(".par2")))
+        End Using
     End Sub
 
     <Fact>

@@ -112,8 +112,9 @@ Public Class ExtractTests
     End Sub
 
     <Fact>
-    Public Sub AutoJoinJoinsOnlySplitFilesWhoseNameMatchesAndOverwritesAnExistingFile()
+    Public Sub AutoJoinJoinsOnlySplitFilesWhoseNameMatchesAndOverwritesAnExistingFileSendingItToTheTrash()
         Using app As New App()
+            Environment.SetEnvironmentVariable("XDG_DATA_HOME", app.Data)
             ResetJoinOptions()
             Settings.TextBox_Join_Contains.Text = "movie|clip"
             Settings.CheckBox_Join_Auto.Checked = True
@@ -127,7 +128,27 @@ Public Class ExtractTests
             Assert.Contains("Joining files was skipped: Auto join matches no strings.", Details(app, 0))
             Assert.False(File.Exists(Path.Combine(app.Data, "nomatch", "other.bin")))
             Assert.Contains("Joining files was skipped: Auto join matches no strings.", Details(app, 1))
+            Assert.Equal("old", File.ReadAllText(Path.Combine(app.Data, "Trash", "files", "movie.avi")))
         End Using
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Nothing)
+    End Sub
+
+    <Fact>
+    Public Sub OverwriteWithoutTheRecycleBinDeletesTheExistingFile()
+        Using app As New App()
+            Environment.SetEnvironmentVariable("XDG_DATA_HOME", app.Data)
+            ResetJoinOptions()
+            Settings.CheckBox_Join_All.Checked = True
+            Settings.RadioButton_Join_OverwriteRename_Overwrite.Checked = True
+            Settings.CheckBox_Delete_Permanently.Checked = True
+            Dim par2 As String = MakeSplitSet(app, "permanent", "movie.avi")
+            File.WriteAllText(Path.Combine(app.Data, "permanent", "movie.avi"), "old")
+            app.Queue(par2)
+            app.Run()
+            Assert.Equal(Joined("permanent", "movie.avi"), File.ReadAllBytes(Path.Combine(app.Data, "permanent", "movie.avi")))
+            Assert.False(Directory.Exists(Path.Combine(app.Data, "Trash")))
+        End Using
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Nothing)
     End Sub
 
 #End Region
@@ -371,6 +392,30 @@ Public Class ExtractTests
                 Assert.Contains("Extracting Complete.", Details(app, row))
                 Assert.Equal(12, app.Form.Par2ListView.Items(row).ImageIndex)
             Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmartExtractionLeavesAZipDamagedBeyondRepair()
+        Using app As New App()
+            Settings.RadioButton_Zip_UnzipToSamePath.Checked = True
+            Settings.RadioButton_Zip_JustAsIs.Checked = True
+            Settings.CheckBox_Zip_SmartUnzip.Checked = True
+            Dim dir As String = Directory.CreateDirectory(Path.Combine(app.Data, "damaged")).FullName
+            Using zip As New Ionic.Zip.ZipFile()
+                zip.AddEntry("one.txt", "text of one.txt")
+                zip.AddEntry("inside.bin", RandomBytes("inside", 200000))
+                zip.Save(Path.Combine(dir, "photos.zip"))
+            End Using
+            Dim par2 As String = Protect(dir, "damaged", "photos.zip")
+            Using f As FileStream = File.OpenWrite(Path.Combine(dir, "photos.zip"))
+                f.Position = 1000
+                f.Write(RandomBytes("noise", 100000), 0, 100000)
+            End Using
+            app.Queue(par2)
+            app.Run()
+            Assert.Matches("^Need \( \d+ \) Blocks\.$", app.Status(0))
+            Assert.False(File.Exists(Path.Combine(dir, "one.txt")))
         End Using
     End Sub
 
