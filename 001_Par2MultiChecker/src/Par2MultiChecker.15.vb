@@ -337,7 +337,7 @@ Partial Public Class Par2MultiChecker
 
         ElseIf keyData = Keys.P Then
 
-            ToolButton_PauseResume.PerformClick()
+            If ToolButton_PauseResume.Enabled Then ToolButton_PauseResume.PerformClick()
 
             'CTRL+Up
         ElseIf keyData = (Keys.Control Or Keys.Up) Then
@@ -413,7 +413,7 @@ Partial Public Class Par2MultiChecker
                                 .Multiselect = True
                                 .RestoreDirectory = True
                                 .CheckFileExists = True
-                                .Filter = "Supported Files|*.PAR2;*.SFV;*.MD5|PAR2 Files (*.PAR2)|*.PAR2|SFV Files (*.SFV)|*.SFV|MD5 Files (*.MD5)|*.MD5"
+                                .Filter = "Supported Files|*.PAR2;*.par2;*.SFV;*.sfv;*.MD5;*.md5|PAR2 Files (*.PAR2)|*.PAR2;*.par2|SFV Files (*.SFV)|*.SFV;*.sfv|MD5 Files (*.MD5)|*.MD5;*.md5"
 
                                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
 
@@ -441,7 +441,7 @@ Partial Public Class Par2MultiChecker
                         .Multiselect = True
                         .RestoreDirectory = True
                         .CheckFileExists = True
-                        .Filter = "Supported Files|*.PAR2;*.SFV;*.MD5|PAR2 Files (*.PAR2)|*.PAR2|SFV Files (*.SFV)|*.SFV|MD5 Files (*.MD5)|*.MD5"
+                        .Filter = "Supported Files|*.PAR2;*.par2;*.SFV;*.sfv;*.MD5;*.md5|PAR2 Files (*.PAR2)|*.PAR2;*.par2|SFV Files (*.SFV)|*.SFV;*.sfv|MD5 Files (*.MD5)|*.MD5;*.md5"
 
                         If .ShowDialog = Windows.Forms.DialogResult.OK Then
 

@@ -57,9 +57,11 @@ Module Par2Multi
             Next
         End If
 
+        ' par2 runs under util-linux's setpriv with a parent-death signal, so it ends when this
+        ' helper is ended (Cancel, Skip), as the real helper's own work does.
         Dim p As New Process
-        p.StartInfo.FileName = "par2"
-        p.StartInfo.Arguments = cmdLine.ToString
+        p.StartInfo.FileName = "setpriv"
+        p.StartInfo.Arguments = "--pdeathsig KILL par2 " & cmdLine.ToString
         p.StartInfo.UseShellExecute = False
         p.StartInfo.RedirectStandardOutput = True
         p.StartInfo.RedirectStandardError = True

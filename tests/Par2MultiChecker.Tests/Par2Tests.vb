@@ -127,6 +127,59 @@ Public Class Par2Tests
         Return helper
     End Function
 
+    ''' <summary>Waits until the row is being repaired, then stops the par2 that the helper runs and returns its id.</summary>
+    Private Shared Function HoldRunningRepair(ByVal app As App, ByVal row As Integer) As Integer
+        Dim field As Reflection.FieldInfo = GetType(Global.Par2MultiChecker.Par2MultiChecker).GetField("Par2ProcessInfo", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim par2 As String = Nothing
+        Assert.True(App.RunUntil(Function()
+                                     Dim helper As Process = CType(field.GetValue(app.Form), Process)
+                                     If app.Status(row) <> "Repairing..." OrElse helper Is Nothing OrElse helper.HasExited Then Return False
+                                     par2 = Directory.GetDirectories("/proc").FirstOrDefault(Function(d) State(d).Split(" "c).ElementAtOrDefault(1) = CStr(helper.Id))
+                                     Return par2 IsNot Nothing
+                                 End Function))
+        Process.Start("kill", "-STOP " & Path.GetFileName(par2)).WaitForExit()
+        Return CInt(Path.GetFileName(par2))
+    End Function
+
+    ''' <summary>A process's state and parent id, from /proc/id/stat; "" once it is gone.</summary>
+    Private Shared Function State(ByVal proc As String) As String
+        Try
+            Dim stat As String = File.ReadAllText(Path.Combine(proc, "stat"))
+            Return stat.Substring(stat.LastIndexOf(")"c) + 2)
+        Catch ex As Exception
+            Return ""
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub CancelAndSkipEndTheRunningRepair()
+        Using app As New App()
+            Dim sets As String() = {"r1", "r2"}.Select(Function(s) app.MakeSet(s, size:=15000000)).ToArray()
+            Dim zeros(599999) As Byte
+            For Each par2 As String In sets
+                Using f As FileStream = File.OpenWrite(Path.Combine(Path.GetDirectoryName(par2), "a.bin"))
+                    f.Write(zeros, 0, zeros.Length)
+                End Using
+            Next
+            app.Queue(sets)
+            app.Form.ToolButton_Start.PerformClick()
+            Dim held As New List(Of Integer) From {HoldRunningRepair(app, 0)}
+            app.Form.Par2ListView.Items(0).Selected = True
+            app.Form.ContextMenuItem_SkipCurrentFile.PerformClick()
+            held.Add(HoldRunningRepair(app, 1))
+            app.Form.ToolButton_Cancel.PerformClick()
+            Assert.True(App.RunUntil(Function() Not app.Form.Par2BackgroundWorker.IsBusy AndAlso app.Boxes.Contains("Get a License")))
+            ' A par2 that outlived its helper would go on once let run.
+            Process.Start("kill", "-CONT " & String.Join(" ", held)).WaitForExit()
+            Assert.True(Gui.WaitUntil(Function() held.All(Function(id) State("/proc/" & id) = "" OrElse State("/proc/" & id).StartsWith("Z"))))
+            Assert.Equal({"Skipped by User!", "Cancelled."}, Enumerable.Range(0, 2).Select(AddressOf app.Status))
+            For Each par2 As String In sets
+                Assert.False(File.Exists(Path.Combine(Path.GetDirectoryName(par2), "a.bin.1")))
+                Assert.Equal(zeros, File.ReadAllBytes(Path.Combine(Path.GetDirectoryName(par2), "a.bin")).Take(zeros.Length))
+            Next
+        End Using
+    End Sub
+
     <Fact>
     Public Sub PauseCancelAndSkipActOnTheRunningCheck()
         Using app As New App()

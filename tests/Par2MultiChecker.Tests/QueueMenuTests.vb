@@ -141,6 +141,15 @@ Public Class QueueMenuTests
     End Sub
 
     <Fact>
+    Public Sub PWhileNothingRunsShowsNoBox()
+        Using app As New App()
+            Key(app, Keys.P)
+            Application.DoEvents()
+            Assert.Empty(app.Boxes)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub HHidesTheWindowToTheTrayAndTheIconBringsItBack()
         Using app As New App()
             Key(app, Keys.H)
