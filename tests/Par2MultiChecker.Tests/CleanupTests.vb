@@ -114,20 +114,15 @@ Public Class CleanupTests
     <Fact>
     Public Sub TheZipOptionAloneDeletesTheExtractedZip()
         Using app As New App()
-            Dim dir As String = Directory.CreateDirectory(Path.Combine(app.Data, "zip")).FullName
-            Using zip As New Ionic.Zip.ZipFile()
-                zip.AddEntry("inzip.txt", "inside the zip")
-                zip.Save(Path.Combine(dir, "pack.zip"))
-            End Using
-            Par2Create(dir, "set", "pack.zip")
+            Dim par2 As String = ExtractTests.MakeZipSet(app, "zip", "pack.zip", Nothing, "inzip.txt")
             Settings.RadioButton_Zip_UnzipToSamePath.Checked = True
             Settings.RadioButton_Zip_JustAsIs.Checked = True
             Settings.CheckBox_Delete_ZIPFiles.Checked = True
             Settings.CheckBox_Delete_Permanently.Checked = True
-            app.Queue(dir)
+            app.Queue(par2)
             app.Run()
             Assert.Contains("Deleted Zip files : 1", Lines(app, 0))
-            Assert.Equal({"inzip.txt"}, Names(dir).Where(Function(f) Not f.EndsWith(".par2")))
+            Assert.Equal({"inzip.txt"}, Names(Path.GetDirectoryName(par2)).Where(Function(f) Not f.EndsWith(".par2")))
         End Using
     End Sub
 

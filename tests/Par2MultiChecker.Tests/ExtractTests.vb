@@ -167,7 +167,7 @@ Public Class ExtractTests
     End Sub
 
     ''' <summary>Makes a folder with the ZIP and a PAR2 set that protects it.</summary>
-    Private Shared Function MakeZipSet(ByVal app As App, ByVal folder As String, ByVal zipName As String, ByVal password As String, ParamArray names As String()) As String
+    Friend Shared Function MakeZipSet(ByVal app As App, ByVal folder As String, ByVal zipName As String, ByVal password As String, ParamArray names As String()) As String
         Dim dir As String = Path.Combine(app.Data, folder)
         Directory.CreateDirectory(dir)
         WriteZip(Path.Combine(dir, zipName), password, names)
