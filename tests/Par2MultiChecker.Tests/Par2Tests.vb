@@ -115,12 +115,16 @@ Public Class Par2Tests
         End Using
     End Sub
 
+    ''' <summary>The helper process the form runs for the current row (its Par2ProcessInfo).</summary>
+    Private Shared Function RunningHelper(ByVal app As App) As Process
+        Return CType(GetType(Global.Par2MultiChecker.Par2MultiChecker).GetField("Par2ProcessInfo", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(app.Form), Process)
+    End Function
+
     ''' <summary>Waits until the row's check runs in its own helper process, then stops that process so it stays running.</summary>
     Private Shared Function HoldRunningCheck(ByVal app As App, ByVal row As Integer, ByVal previous As Process) As Process
-        Dim field As Reflection.FieldInfo = GetType(Global.Par2MultiChecker.Par2MultiChecker).GetField("Par2ProcessInfo", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Dim helper As Process = Nothing
         Assert.True(App.RunUntil(Function()
-                                     helper = CType(field.GetValue(app.Form), Process)
+                                     helper = RunningHelper(app)
                                      Return app.Status(row) = "Checking ( 0% )" AndAlso helper IsNot Nothing AndAlso helper IsNot previous AndAlso Not helper.HasExited
                                  End Function))
         Process.Start("kill", "-STOP " & helper.Id).WaitForExit()
@@ -129,10 +133,9 @@ Public Class Par2Tests
 
     ''' <summary>Waits until the row is being repaired, then stops the par2 that the helper runs and returns its id.</summary>
     Private Shared Function HoldRunningRepair(ByVal app As App, ByVal row As Integer) As Integer
-        Dim field As Reflection.FieldInfo = GetType(Global.Par2MultiChecker.Par2MultiChecker).GetField("Par2ProcessInfo", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Dim par2 As String = Nothing
         Assert.True(App.RunUntil(Function()
-                                     Dim helper As Process = CType(field.GetValue(app.Form), Process)
+                                     Dim helper As Process = RunningHelper(app)
                                      If app.Status(row) <> "Repairing..." OrElse helper Is Nothing OrElse helper.HasExited Then Return False
                                      par2 = Directory.GetDirectories("/proc").FirstOrDefault(Function(d) State(d).Split(" "c).ElementAtOrDefault(1) = CStr(helper.Id))
                                      Return par2 IsNot Nothing
