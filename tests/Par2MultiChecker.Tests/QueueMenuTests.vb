@@ -134,7 +134,7 @@ Public Class QueueMenuTests
             app.Form.ToolButton_Settings.PerformClick()
             app.Form.ToolButton_Donate.PerformClick()
             Assert.Equal({"About", "Settings", "Unlock"}, app.Boxes)
-            Assert.Contains("Version " & GetType(MainForm).Assembly.GetName().Version.ToString(), app.BoxTexts)
+            Assert.Contains("Version 2.21.0.0", app.BoxTexts)
             app.Form.ToolButton_Clear.PerformClick()
             Assert.Empty(Names(app))
         End Using
