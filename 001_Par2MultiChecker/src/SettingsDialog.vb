@@ -33,11 +33,10 @@ Partial Public Class SettingsDialog
     Dim INI As New INIClass
     Dim EmptyValue As Boolean
     ''' <summary>
-    ''' Declared with Long, which is 64-bit in Visual Basic, so each argument is passed as a 64-bit
-    ''' value. Check the types against the native signature before calling this or changing the
-    ''' declaration.
+    ''' The native signature takes two 32-bit values (LONG, UINT) and two pointers, so the event and
+    ''' flags are Integer and the items IntPtr.
     ''' </summary>
-    Private Declare Sub SHChangeNotify Lib "shell32.dll" (ByVal wEventId As Long, ByVal uFlags As Long, ByVal dwItem1 As Long, ByVal dwItem2 As Long)
+    Private Declare Sub SHChangeNotify Lib "shell32.dll" (ByVal wEventId As Integer, ByVal uFlags As Integer, ByVal dwItem1 As IntPtr, ByVal dwItem2 As IntPtr)
     ''' <summary>
     ''' The string is marshalled as a pointer to a UTF-16 buffer that is only valid for the duration
     ''' of the call. The receiver must not keep the pointer.
