@@ -83,7 +83,7 @@ Public Class SnapToDesktopBorder
 
             'this information provides the working area which represents the usable portion of the screen
             'this area takes the task bar into account
-            Dim desktopWorkingArea As Rectangle = Screen.GetWorkingArea(clientForm.ClientRectangle)
+            Dim desktopWorkingArea As Rectangle = Screen.GetWorkingArea(clientForm)
 
             ' In mSnapOffset pixels of the left screen edge
             If posInfo.x >= desktopWorkingArea.X - mSnapOffset AndAlso posInfo.x <= desktopWorkingArea.X + mSnapOffset Then
@@ -92,8 +92,8 @@ Public Class SnapToDesktopBorder
 
             'If the height of the working area is < the bounds the taskbar is at the bottom or top
             Dim DesktopBounds As Drawing.Rectangle
-            DesktopBounds = Screen.GetBounds(Screen.PrimaryScreen.Bounds)
-            ' Primary screen height minus working area height, e.g. 1080 - 1040 = 40; it is 0 when
+            DesktopBounds = Screen.GetBounds(clientForm)
+            ' Screen height minus working area height, e.g. 1080 - 1040 = 40; it is 0 when
             ' nothing reduces the height.
             Dim TaskBarHeight As Integer = DesktopBounds.Height - desktopWorkingArea.Height
 
