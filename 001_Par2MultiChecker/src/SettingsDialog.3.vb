@@ -612,8 +612,9 @@ Partial Public Class SettingsDialog
     Private Sub TextBox_RARExtraction_FolderPath_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox_RARExtraction_Path.TextChanged
 
         ' Assigning Text here raises TextChanged again only when the replacement changed
-        ' something. The second pass finds nothing to replace and stops.
-        TextBox_RARExtraction_Path.Text = TextBox_RARExtraction_Path.Text.Replace("\\", "\")
+        ' something. The second pass finds nothing to replace and stops. The first character is
+        ' kept, so a network path keeps its leading "\\".
+        TextBox_RARExtraction_Path.Text = Mid(TextBox_RARExtraction_Path.Text, 1, 1) & Mid(TextBox_RARExtraction_Path.Text, 2).Replace("\\", "\")
         Par2MultiChecker.RARExtractToOtherLocationPath = TextBox_RARExtraction_Path.Text
         ShowErrors(TextBox_RARExtraction_Path, CheckBox_RARExtraction_AnotherPath, True)
 

@@ -130,9 +130,9 @@ Partial Public Class SettingsDialog
     ''' </param>
     Private Sub TextBox_Move_FolderPath_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox_FolderSettings_MovePath.TextChanged
         ' Setting Text here raises TextChanged again, and the nested call repeats the replacement
-        ' until no double backslash is left. "C:\\Data" becomes "C:\Data"; three backslashes
-        ' become two, then one.
-        TextBox_FolderSettings_MovePath.Text = TextBox_FolderSettings_MovePath.Text.Replace("\\", "\")
+        ' until no double backslash is left after the first character. "C:\\Data" becomes
+        ' "C:\Data"; three backslashes become two, then one; a network path keeps its leading "\\".
+        TextBox_FolderSettings_MovePath.Text = Mid(TextBox_FolderSettings_MovePath.Text, 1, 1) & Mid(TextBox_FolderSettings_MovePath.Text, 2).Replace("\\", "\")
         Par2MultiChecker.MoveFolderToPath = TextBox_FolderSettings_MovePath.Text
         ShowErrors(TextBox_FolderSettings_MovePath, CheckBox_FolderSettings_Move, True)
     End Sub
@@ -458,7 +458,7 @@ Partial Public Class SettingsDialog
     ''' </param>
     Private Sub TextBox_Monitor_SearchPath_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox_Monitor_Path.TextChanged
         ' The same re-entrant collapsing of double backslashes as for the move path.
-        TextBox_Monitor_Path.Text = TextBox_Monitor_Path.Text.Replace("\\", "\")
+        TextBox_Monitor_Path.Text = Mid(TextBox_Monitor_Path.Text, 1, 1) & Mid(TextBox_Monitor_Path.Text, 2).Replace("\\", "\")
         Par2MultiChecker.MonitorFolderPath = TextBox_Monitor_Path.Text
 
         ShowErrors(TextBox_Monitor_Path, CheckBox_Monitor_SearchPath, True)

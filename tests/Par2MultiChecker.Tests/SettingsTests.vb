@@ -123,6 +123,18 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub ANetworkPathKeepsItsLeadingDoubleBackslash()
+        Using app As New App()
+            Dim dialog As SettingsDialog = Global.Par2MultiChecker.My.MyProject.Forms.SettingsDialog
+            For Each box As TextBox In {dialog.TextBox_FolderSettings_MovePath, dialog.TextBox_RARExtraction_Path, dialog.TextBox_Monitor_Path}
+                box.Text = "\\server\share\\done"
+                Assert.Equal("\\server\share\done", box.Text)
+            Next
+            Assert.Equal("\\server\share\done", app.Form.MoveFolderToPath)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SaveLogWritesTheLogFile()
         Using app As New Gui()
             Dim log As String = Path.Combine(app.Data, "saved.log")
