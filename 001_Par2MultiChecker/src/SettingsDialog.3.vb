@@ -323,7 +323,7 @@ Partial Public Class SettingsDialog
         Dim objFolder = New FolderBrowserDialog
         With objFolder
             .ShowNewFolderButton = True
-            .RootFolder = System.Environment.SpecialFolder.DesktopDirectory
+            .RootFolder = System.Environment.SpecialFolder.Desktop
             .SelectedPath = TextBox_FolderSettings_MovePath.Text
             .Description = "Select the new destination to move the folder"
 
@@ -341,7 +341,7 @@ Partial Public Class SettingsDialog
         Dim objFolder = New FolderBrowserDialog
         With objFolder
             .ShowNewFolderButton = True
-            .RootFolder = System.Environment.SpecialFolder.DesktopDirectory
+            .RootFolder = System.Environment.SpecialFolder.Desktop
             .SelectedPath = TextBox_RARExtraction_Path.Text
             .Description = "Select the new destination to extract the files"
 

@@ -434,7 +434,7 @@ Partial Public Class SettingsDialog
         Dim fbdNewFolder As FolderBrowserDialog = New FolderBrowserDialog()
         With fbdNewFolder
             .ShowNewFolderButton = True
-            .RootFolder = Environment.SpecialFolder.DesktopDirectory
+            .RootFolder = Environment.SpecialFolder.Desktop
             ' Seeded with the current text so the dialog opens at the configured folder where it
             ' can.
             .SelectedPath = TextBox_Monitor_Path.Text

@@ -8,8 +8,8 @@ Partial Public Class SettingsDialog
         Dim Dialog As New FolderBrowserDialog
         With Dialog
             .ShowNewFolderButton = True
-            .RootFolder = Environment.SpecialFolder.DesktopDirectory
-            .SelectedPath = TextBox_RARExtraction_Path.Text
+            .RootFolder = Environment.SpecialFolder.Desktop
+            .SelectedPath = TextBox_Zip_UnzipPath.Text
             .Description = "Select the new destination to extract the files"
 
             ' get the selected path from the user:
@@ -273,7 +273,7 @@ Partial Public Class SettingsDialog
         Dim Dialog As New FolderBrowserDialog
         With Dialog
             .ShowNewFolderButton = True
-            .RootFolder = Environment.SpecialFolder.DesktopDirectory
+            .RootFolder = Environment.SpecialFolder.Desktop
             ' Opens the dialog at the current path; an empty or invalid path falls back to
             ' RootFolder.
             .SelectedPath = TextBox_Join_Path.Text
