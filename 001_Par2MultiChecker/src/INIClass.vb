@@ -85,8 +85,9 @@ Public Class INIClass
             ElseIf Not IO.File.Exists(INIPath) Then
                 My.Computer.FileSystem.WriteAllText(INIPath, "[" & SectionName & "]", False, System.Text.Encoding.Unicode)
             End If
-        Catch ex As Exception
-            ' OpenError raises here, so a failed file creation stops before the write below.
+        Catch ex As Exception When INIPath <> ""
+            ' OpenError raises here, so a failed file creation stops before the write below. The
+            ' missing-path error above is not caught here and reaches the caller as it is.
             OpenError(INIErrors.INI_ECreate)
         End Try
         API_Unicode.WritePrivateProfileString(SectionName, KeyName, TheValue, INIPath)
@@ -98,9 +99,9 @@ Public Class INIClass
                 OpenError(INIErrors.INI_EPath)
                 Exit Sub
             ElseIf Not IO.File.Exists(INIPath) Then
-                My.Computer.FileSystem.WriteAllText(INIPath, "[" & SectionName & "]", False, System.Text.Encoding.Unicode)
+                My.Computer.FileSystem.WriteAllText(INIPath, "[" & SectionName & "]", False, System.Text.Encoding.Default)
             End If
-        Catch ex As Exception
+        Catch ex As Exception When INIPath <> ""
             OpenError(INIErrors.INI_ECreate)
         End Try
         API_Ansi.WritePrivateProfileString(SectionName, KeyName, TheValue, INIPath)
