@@ -47,10 +47,10 @@ Public Class VistaThemes
     End Enum
     Public styles As LVS_EX
     ''' <summary>
-    ''' These tree-view values share numbers with LVS_EX_SINGLEROW, LVS_EX_HIDELABELS and
-    ''' LVS_EX_DOUBLEBUFFER, so do not mix them into an LVS_EX mask.
+    ''' These tree-view values share numbers with LVS_EX_ONECLICKACTIVATE, LVS_EX_FULLROWSELECT and
+    ''' LVS_EX_CHECKBOXES, so do not mix them into an LVS_EX mask.
     ''' </summary>
-    Public Const TVS_EX_FADEINOUTEXPANDOS As Integer = 262144
-    Public Const TVS_EX_AUTOHSCROLL As Integer = 131072
-    Public Const TVS_EX_DOUBLEBUFFER As Integer = 65536
+    Public Const TVS_EX_FADEINOUTEXPANDOS As Integer = 64
+    Public Const TVS_EX_AUTOHSCROLL As Integer = 32
+    Public Const TVS_EX_DOUBLEBUFFER As Integer = 4
 End Class
