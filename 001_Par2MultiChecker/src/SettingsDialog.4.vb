@@ -254,6 +254,7 @@ Partial Public Class SettingsDialog
             If ReadHTML = "2.21" Then
                 IsAvailable = False
             Else
+                sr.Close()
                 stream = mywebclient.OpenRead(My.Settings.DownloadServer & "versioninfo.txt")
                 sr = New StreamReader(stream)
                 ReadHTML = sr.ReadToEnd()
@@ -266,9 +267,10 @@ Partial Public Class SettingsDialog
             sr.Close()
 
         Catch ex As Exception
-            ' On any failure the flags keep the values they had before, and RunWorkerCompleted
-            ' acts on those.
+            ' On any failure the flags keep the values they had before, so the check is marked
+            ' cancelled and RunWorkerCompleted does not report on them.
             MsgBox(ex.Message)
+            e.Cancel = True
         End Try
     End Sub
 
@@ -282,6 +284,12 @@ Partial Public Class SettingsDialog
     ''' The event data.
     ''' </param>
     Private Sub BackgroundWorker_Updates_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker_Updates.RunWorkerCompleted
+        If e.Cancelled Then
+            ' The check failed and its error was shown; the button is given back for another check.
+            Button_CheckForUpdates.Text = "Check for updates"
+            Button_CheckForUpdates.Enabled = True
+            Exit Sub
+        End If
         If IsAvailable = False Then
             ' On this path the button stays disabled with its checking text, so no second check
             ' can be started from it.
