@@ -520,9 +520,8 @@ Partial Public Class SettingsDialog
                 Button_OK.Enabled = False
             Else
                 ErrorAvailable = False
-                ' Clear removes the error icons from every control on this provider, not only
-                ' TextBoxControl, so one valid field hides errors shown on other fields.
-                ErrorProvider1.Clear()
+                ' Only this control's icon is removed; errors shown on other fields stay.
+                ErrorProvider1.SetError(TextBoxControl, "")
                 Button_OK.Enabled = True
             End If
 
@@ -549,7 +548,7 @@ Partial Public Class SettingsDialog
         Else
             Button_OK.Enabled = True
             ErrorAvailable = False
-            ErrorProvider1.Clear()
+            ErrorProvider1.SetError(TextBoxControl, "")
         End If
 
         Return ErrorAvailable
@@ -601,7 +600,7 @@ Partial Public Class SettingsDialog
         End If
 
         ' ShowErrors2 only ever sets ErrorAvailable and never clears it, so the field and the
-        ' result stay true if any earlier check on the form failed.
+        ' result stay true if any earlier ShowErrors2 check in the same close failed.
         Return ErrorAvailable
     End Function
 
@@ -722,6 +721,7 @@ Partial Public Class SettingsDialog
 #Region "+ Errors on Form Closing"
 
     Private Sub Par2MultiCheckerSettingsDialog_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ErrorAvailable = False
         ShowErrors2(TextBox_Delete_UnwantedExtensions, CheckBox_Delete_UnwantedExtensions, False)
         ShowErrors2(TextBox_Monitor_Path, CheckBox_Monitor_SearchPath, True)
 
@@ -732,8 +732,7 @@ Partial Public Class SettingsDialog
         ShowErrors2(TextBox_FolderSettings_MovePath, CheckBox_FolderSettings_Move, True)
         ShowErrors2(TextBox_FolderSettings_UnwantedCharacters, CheckBox_FolderSettings_UnwantedCharacters, False)
 
-        ' The flag holds what the ShowErrors2 calls above added, on top of whatever ShowErrors
-        ' last left in it.
+        ' The flag is reset above, so it holds only what the ShowErrors2 calls found now.
         If ErrorAvailable = True Then e.Cancel = True
         If EmptyValue = True Then
             Label_Errors.Visible = True
