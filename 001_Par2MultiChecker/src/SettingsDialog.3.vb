@@ -192,11 +192,10 @@ Partial Public Class SettingsDialog
                     RunAsAdmin = True
                 End If
 
-                ' If the EnableLUA value is absent, GetValue returns the string "Default Value",
-                ' and comparing that string with 0 throws. Control then jumps to the outer Catch
-                ' and the log copy below is skipped. If the whole policy key is absent, GetValue
+                ' If the EnableLUA value is absent, GetValue returns 1, the value Windows assumes,
+                ' so UACIsEnabled becomes True. If the whole policy key is absent, GetValue
                 ' returns Nothing, which equals 0, so UACIsEnabled becomes False.
-                Dim ApplicationChecked As Object = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\Microsoft\Windows\CurrentVersion\Policies\System", "EnableLUA", "Default Value")
+                Dim ApplicationChecked As Object = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\Microsoft\Windows\CurrentVersion\Policies\System", "EnableLUA", 1)
                 If ApplicationChecked = 0 Then
                     UACIsEnabled = False
                 Else
