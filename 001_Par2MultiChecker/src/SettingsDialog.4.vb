@@ -615,11 +615,11 @@ Partial Public Class SettingsDialog
     ''' </param>
     Private Sub Timer_MonitorPath_Tick(sender As Object, e As EventArgs) Handles Timer_MonitorPath.Tick
         ' Any failing statement is skipped and the tick goes on with the next line. This covers a
-        ' missing monitor path or starting the subfolder worker while it is busy.
+        ' missing monitor path.
         On Error Resume Next
-        ' Scanning is skipped while the drag-drop worker is busy, so a tick never clears the lists
-        ' that worker is using.
-        If Not Par2MultiChecker.Par2BackgroundWorkerDragDrop.IsBusy = True Then
+        ' Scanning is skipped while the drag-drop or the subfolder worker is busy, so a tick never
+        ' clears the lists that worker is using.
+        If Not Par2MultiChecker.Par2BackgroundWorkerDragDrop.IsBusy = True AndAlso Not Par2MultiChecker.BackgroundWorker_SubFolders.IsBusy Then
             If Par2MultiChecker.NotifyIcon1.Visible = True Then
                 Par2MultiChecker.NotifyIcon1.ShowBalloonTip(10, "Par2MultiChecker", _
                                      "Searching for new files to be added...", _
@@ -676,9 +676,9 @@ Partial Public Class SettingsDialog
                 Par2MultiChecker.BackgroundWorker_SubFolders.RunWorkerAsync()
             End If
 
-            ' In the subfolder branch this runs right after the worker is started, so it reads the
-            ' list before that worker has finished.
-            If Par2MultiChecker.Par2ListView.Items.Count = 0 Then
+            ' In the subfolder branch the worker has not finished yet; its RunWorkerCompleted shows
+            ' this message itself.
+            If Par2MultiChecker.IncludeSubFolders = False AndAlso Par2MultiChecker.Par2ListView.Items.Count = 0 Then
                 Par2MultiChecker.Label_Status.Text = "Nothing Found!"
             End If
         End If
