@@ -98,11 +98,11 @@ Public Class SnapToDesktopBorder
             Dim TaskBarHeight As Integer = DesktopBounds.Height - desktopWorkingArea.Height
 
             ' If the top of the window is in mSnapOffset pixels of the top screen edge (area not covered by task bar)
-            If posInfo.y >= -mSnapOffset AndAlso desktopWorkingArea.Y > 0 AndAlso posInfo.y <= TaskBarHeight + mSnapOffset OrElse desktopWorkingArea.Y <= 0 AndAlso posInfo.y <= mSnapOffset Then
+            If posInfo.y >= DesktopBounds.Y - mSnapOffset AndAlso desktopWorkingArea.Y > DesktopBounds.Y AndAlso posInfo.y <= DesktopBounds.Y + TaskBarHeight + mSnapOffset OrElse desktopWorkingArea.Y <= DesktopBounds.Y AndAlso posInfo.y <= DesktopBounds.Y + mSnapOffset Then
                 If TaskBarHeight > 0 Then
                     posInfo.y = desktopWorkingArea.Y
                 Else
-                    posInfo.y = 0
+                    posInfo.y = DesktopBounds.Y
                 End If
             End If
 
