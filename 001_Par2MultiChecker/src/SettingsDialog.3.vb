@@ -134,41 +134,41 @@ Partial Public Class SettingsDialog
                 ' that exists decides it. If none of the extension keys exist, the buttons keep
                 ' whatever state they already had.
                 If My.Computer.Registry.ClassesRoot.OpenSubKey(".par2") IsNot Nothing Then
-                    Using ClassKeyMain0 As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey("PAR2_Recovery_Volume\shell\open")
-                        ' This text must stay identical to the open verb written in
-                        ' CreateFileAssociation, or an existing association will not be recognised.
-                        If Not ClassKeyMain0 Is Nothing AndAlso ClassKeyMain0.GetValue("") = "&Open with Par2MultiChecker" Then
-                            Button_AssociateYes.Enabled = False
-                            Button_AssociateNo.Enabled = True
-                        Else
-                            Button_AssociateYes.Enabled = True
-                            Button_AssociateNo.Enabled = False
-                        End If
-                    End Using
+                    Dim ClassKeyMain0 As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey("PAR2_Recovery_Volume\shell\open")
+                    ' This text must stay identical to the open verb written in
+                    ' CreateFileAssociation, or an existing association will not be recognised.
+                    If Not ClassKeyMain0 Is Nothing AndAlso ClassKeyMain0.GetValue("") = "&Open with Par2MultiChecker" Then
+                        Button_AssociateYes.Enabled = False
+                        Button_AssociateNo.Enabled = True
+                    Else
+                        Button_AssociateYes.Enabled = True
+                        Button_AssociateNo.Enabled = False
+                    End If
+                    If ClassKeyMain0 IsNot Nothing Then ClassKeyMain0.Close()
                 End If
 
                 If My.Computer.Registry.ClassesRoot.OpenSubKey(".sfv") IsNot Nothing Then
-                    Using ClassKeyMain1 As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey("SFV_Checksum_File\shell\open")
-                        If Not ClassKeyMain1 Is Nothing AndAlso ClassKeyMain1.GetValue("") = "&Open with Par2MultiChecker" Then
-                            Button_AssociateYes.Enabled = False
-                            Button_AssociateNo.Enabled = True
-                        Else
-                            Button_AssociateYes.Enabled = True
-                            Button_AssociateNo.Enabled = False
-                        End If
-                    End Using
+                    Dim ClassKeyMain1 As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey("SFV_Checksum_File\shell\open")
+                    If Not ClassKeyMain1 Is Nothing AndAlso ClassKeyMain1.GetValue("") = "&Open with Par2MultiChecker" Then
+                        Button_AssociateYes.Enabled = False
+                        Button_AssociateNo.Enabled = True
+                    Else
+                        Button_AssociateYes.Enabled = True
+                        Button_AssociateNo.Enabled = False
+                    End If
+                    If ClassKeyMain1 IsNot Nothing Then ClassKeyMain1.Close()
                 End If
 
                 If My.Computer.Registry.ClassesRoot.OpenSubKey(".md5") IsNot Nothing Then
-                    Using ClassKeyMain2 As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey("MD5_Checksum_File\shell\open")
-                        If Not ClassKeyMain2 Is Nothing AndAlso ClassKeyMain2.GetValue("") = "&Open with Par2MultiChecker" Then
-                            Button_AssociateYes.Enabled = False
-                            Button_AssociateNo.Enabled = True
-                        Else
-                            Button_AssociateYes.Enabled = True
-                            Button_AssociateNo.Enabled = False
-                        End If
-                    End Using
+                    Dim ClassKeyMain2 As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey("MD5_Checksum_File\shell\open")
+                    If Not ClassKeyMain2 Is Nothing AndAlso ClassKeyMain2.GetValue("") = "&Open with Par2MultiChecker" Then
+                        Button_AssociateYes.Enabled = False
+                        Button_AssociateNo.Enabled = True
+                    Else
+                        Button_AssociateYes.Enabled = True
+                        Button_AssociateNo.Enabled = False
+                    End If
+                    If ClassKeyMain2 IsNot Nothing Then ClassKeyMain2.Close()
 
                 End If
             Catch ex As Exception

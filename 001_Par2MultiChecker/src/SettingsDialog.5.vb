@@ -111,28 +111,28 @@ Partial Public Class SettingsDialog
     Function StartProcess(ByVal procName As String, ByVal procArgs As String, ByVal worDir As String, ByVal runasAdmin As Boolean)
         Try
             ' Prepare the process to run
-            Using proc As New Process()
-                ' Enter the executable to run, including the complete path
-                proc.StartInfo.FileName = procName
-                ' Enter in the command line arguments, everything you would enter after the executable name itself
-                proc.StartInfo.Arguments = procArgs
-                proc.StartInfo.WorkingDirectory = worDir
-                ' Do not show a console window
-                proc.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-                If runasAdmin Then
-                    ' The runas verb requests elevation through the shell. Both callers here pass
-                    ' False.
-                    proc.StartInfo.Verb = "runas"
-                End If
-                ' Run the external process & wait for it to finish
-                proc.Start()
-                ' Blocks the UI thread until the external process exits, so the dialog stops
-                ' responding while it runs.
-                proc.WaitForExit()
+            Dim proc As New Process()
+            ' Enter the executable to run, including the complete path
+            proc.StartInfo.FileName = procName
+            ' Enter in the command line arguments, everything you would enter after the executable name itself
+            proc.StartInfo.Arguments = procArgs
+            proc.StartInfo.WorkingDirectory = worDir
+            ' Do not show a console window
+            proc.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
+            If runasAdmin Then
+                ' The runas verb requests elevation through the shell. Both callers here pass
+                ' False.
+                proc.StartInfo.Verb = "runas"
+            End If
+            ' Run the external process & wait for it to finish
+            proc.Start()
+            ' Blocks the UI thread until the external process exits, so the dialog stops
+            ' responding while it runs.
+            proc.WaitForExit()
 
-                ' Retrieve the app's exit code
-                Return proc.ExitCode.ToString
-            End Using
+            ' Retrieve the app's exit code
+            StartProcess = proc.ExitCode.ToString
+            proc.Dispose()
         Catch ex As Exception
             ' The error is shown to the user and also returned.
             MsgBox(ex.Message)
