@@ -366,7 +366,7 @@ Partial Public Class Par2MultiChecker
             End If
 
             'Del
-        ElseIf keyData = Keys.Delete Then
+        ElseIf keyData = Keys.Delete AndAlso Me.Par2ListView.SelectedItems.Count > 0 Then
 
             'Remove
             If Me.Par2ListView.SelectedItems(0).SubItems(1).Text.Contains("Checking") Or Me.Par2ListView.SelectedItems(0).SubItems(1).Text.Contains("Extracting Files...") Or Me.Par2ListView.SelectedItems(0).SubItems(1).Text.Contains("Repairing") Then
@@ -556,7 +556,8 @@ Partial Public Class Par2MultiChecker
 
         On Error Resume Next
 
-        Label_Status.Text = "Searching for files in Subfolders... ( Press Esc to Cancel )"
+        ' The form's controls and the add step are handed to the form's thread through Invoke.
+        Me.Invoke(New Action(Of Control, String)(Sub(c, text) c.Text = text), Label_Status, "Searching for files in Subfolders... ( Press Esc to Cancel )")
 
         'This event handler is where the time-consuming work is done.
 
@@ -595,9 +596,9 @@ Partial Public Class Par2MultiChecker
 
         Else
 
-            Label_Status.Text = "Adding supported files..."
+            Me.Invoke(New Action(Of Control, String)(Sub(c, text) c.Text = text), Label_Status, "Adding supported files...")
 
-            DragDropFiles()
+            Me.Invoke(New MethodInvoker(AddressOf DragDropFiles))
 
         End If
 

@@ -64,10 +64,14 @@ Public Class QueueTests
                 Directory.CreateDirectory(Path.Combine(app.Data, "top", name))
                 File.WriteAllText(Path.Combine(app.Data, "top", name, name & ".par2"), "")
             Next
+            ' The add step ends on the form's thread, as a drop's does.
+            Dim completedOn As Integer = 0
+            AddHandler app.Form.Par2BackgroundWorkerDragDrop.RunWorkerCompleted, Sub() completedOn = Threading.Thread.CurrentThread.ManagedThreadId
             app.Form.SubFoldersListBox.Items.Add(Path.Combine(app.Data, "top"))
             app.Form.BackgroundWorker_SubFolders.RunWorkerAsync()
-            Assert.True(App.RunUntil(Function() app.Form.Par2ListView.Items.Count = 2 AndAlso Not app.Form.BackgroundWorker_SubFolders.IsBusy AndAlso Not app.Form.Par2BackgroundWorkerDragDrop.IsBusy))
+            Assert.True(App.RunUntil(Function() app.Form.Par2ListView.Items.Count = 2 AndAlso Not app.Form.BackgroundWorker_SubFolders.IsBusy AndAlso Not app.Form.Par2BackgroundWorkerDragDrop.IsBusy AndAlso completedOn <> 0))
             Assert.Equal({"one.par2", "two.par2"}, Queued(app))
+            Assert.Equal(Threading.Thread.CurrentThread.ManagedThreadId, completedOn)
         End Using
     End Sub
 
