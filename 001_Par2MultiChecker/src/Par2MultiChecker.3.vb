@@ -99,7 +99,7 @@ Partial Public Class Par2MultiChecker
             Else
                 RadButton.Checked = False
             End If
-            Return False
+            Return RadButton.Checked
 
         Catch ex As Exception
             Return False
@@ -120,7 +120,7 @@ Partial Public Class Par2MultiChecker
             NumericBox.Value = CDec(INIClass.INIRead(StoreSettingsPath, INISection, NumericBox.Name))
 
         Catch ex As Exception
-            NumericBox.Value = CDec("")
+            NumericBox.Value = NumericBox.Minimum
         End Try
     End Sub
 

@@ -150,4 +150,15 @@ Public Class SettingsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AnIniWithoutTheMinutesLoadsTheLowestValue()
+        Using app As New App()
+            Dim minutes As NumericUpDown = Global.Par2MultiChecker.My.MyProject.Forms.SettingsDialog.NumericUpDown_Monitor_ScanMinutes
+            minutes.Value = 7
+            WriteIni(app.Form.StoreSettingsPath, "[MonitorSettings]" & vbLf & "NumericUpDown_Monitor_PathMinutes=5" & vbLf)
+            app.Form.LoadNumericState(minutes, "MonitorSettings")
+            Assert.Equal(1D, minutes.Value)
+        End Using
+    End Sub
+
 End Class
