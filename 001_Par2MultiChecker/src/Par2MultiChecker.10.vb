@@ -58,10 +58,10 @@ Partial Public Class Par2MultiChecker
                         Par2TreeView.SelectedNode = selectedNode
                         ' Selects the list row at the node's index only when it is the same item.
                         ' The names are compared because tree and list are paired purely by
-                        ' position.
-                        If Par2TreeView.SelectedNode.Text = Par2ListView.Items(selectedNode.Index).Text Then
+                        ' position. A detail line under a node is paired with no row.
+                        If selectedNode.Parent Is Nothing AndAlso Par2TreeView.SelectedNode.Text = Par2ListView.Items(selectedNode.Index).Text Then
                             Par2ListView.Items(selectedNode.Index).Selected = True
-                        Else
+                        ElseIf selectedNode.Parent Is Nothing Then
                             Par2ListView.Items(selectedNode.Index).Selected = False
                         End If
                     End If
@@ -289,7 +289,7 @@ Partial Public Class Par2MultiChecker
             Focus()
             DoneDialog.StartPosition = FormStartPosition.CenterScreen
             If TopMost = True Then
-                TopMost = True
+                DoneDialog.TopMost = True
             Else
                 DoneDialog.TopMost = False
             End If
@@ -379,8 +379,9 @@ Partial Public Class Par2MultiChecker
         End If
         Done_Cancelled += 1
         Par2ProcessInfo.Kill()
-        ToolButton_Clear.Enabled = True
-        ToolButton_Start.Enabled = True
+        ' A run still ending gives Clear and Start back in its completion handler.
+        ToolButton_Clear.Enabled = Not Par2BackgroundWorker.IsBusy
+        ToolButton_Start.Enabled = Not Par2BackgroundWorker.IsBusy
         ToolButton_PauseResume.Enabled = False
         ToolButton_Cancel.Enabled = False
         ErrorProvider1.Clear()
