@@ -125,9 +125,9 @@ par2VerifyProcess.StartInfo.RedirectStandardOutput = True
 par2VerifyProcess.StartInfo.UseShellExecute = False
 par2VerifyProcess.StartInfo.CreateNoWindow = True
 par2VerifyProcess.Start()
+AddHandler par2VerifyProcess.OutputDataReceived, AddressOf Par2OnOutputDataReceived
 par2VerifyProcess.BeginOutputReadLine()
 Par2ProcessInfo = par2VerifyProcess
-AddHandler par2VerifyProcess.OutputDataReceived, AddressOf Par2OnOutputDataReceived
 ' Blocks the worker until the tool exits, so the status and flags read below belong to this item.
 par2VerifyProcess.WaitForExit()
 ElseIf Use2Process = True AndAlso VerifyOnly = False Then
@@ -139,9 +139,9 @@ par2VerifyProcess.StartInfo.RedirectStandardOutput = True
 par2VerifyProcess.StartInfo.UseShellExecute = False
 par2VerifyProcess.StartInfo.CreateNoWindow = True
 par2VerifyProcess.Start()
+AddHandler par2VerifyProcess.OutputDataReceived, AddressOf Par2OnOutputDataReceived
 par2VerifyProcess.BeginOutputReadLine()
 Par2ProcessInfo = par2VerifyProcess
-AddHandler par2VerifyProcess.OutputDataReceived, AddressOf Par2OnOutputDataReceived
 par2VerifyProcess.WaitForExit()
 If ReadyToRepair = True Then
 Label_Status.Text = "Repairing..."
@@ -161,9 +161,9 @@ par2RepairProcess.StartInfo.RedirectStandardOutput = True
 par2RepairProcess.StartInfo.UseShellExecute = False
 par2RepairProcess.StartInfo.CreateNoWindow = True
 par2RepairProcess.Start()
+AddHandler par2RepairProcess.OutputDataReceived, AddressOf Par2OnOutputDataReceivedPar2ProcessRepair
 par2RepairProcess.BeginOutputReadLine()
 Par2ProcessInfo = par2RepairProcess
-AddHandler par2RepairProcess.OutputDataReceived, AddressOf Par2OnOutputDataReceivedPar2ProcessRepair
 par2RepairProcess.WaitForExit()
 End If
 ElseIf VerifyOnly = True Then
@@ -175,9 +175,9 @@ par2VerifyProcess.StartInfo.RedirectStandardOutput = True
 par2VerifyProcess.StartInfo.UseShellExecute = False
 par2VerifyProcess.StartInfo.CreateNoWindow = True
 par2VerifyProcess.Start()
+AddHandler par2VerifyProcess.OutputDataReceived, AddressOf Par2OnOutputDataReceived
 par2VerifyProcess.BeginOutputReadLine()
 Par2ProcessInfo = par2VerifyProcess
-AddHandler par2VerifyProcess.OutputDataReceived, AddressOf Par2OnOutputDataReceived
 par2VerifyProcess.WaitForExit()
 End If
 Else
@@ -190,9 +190,9 @@ SFV_MD5_Process.StartInfo.RedirectStandardOutput = True
 SFV_MD5_Process.StartInfo.UseShellExecute = False
 SFV_MD5_Process.StartInfo.CreateNoWindow = True
 SFV_MD5_Process.Start()
+AddHandler SFV_MD5_Process.OutputDataReceived, AddressOf SFV_MD5_OnOutputDataReceived
 SFV_MD5_Process.BeginOutputReadLine()
 Par2ProcessInfo = SFV_MD5_Process
-AddHandler SFV_MD5_Process.OutputDataReceived, AddressOf SFV_MD5_OnOutputDataReceived
 SFV_MD5_Process.WaitForExit()
 
 End If
