@@ -277,11 +277,11 @@ Verify()
                                  Size = INIClass.INIRead(StoreSettingsPath, "MainSettings", "Size")
                                  WindowSt = INIClass.INIRead(StoreSettingsPath, "MainSettings", "WindowState")
 
-                                 ' Only the first match is used and any minus sign is removed, so
-                                 ' "{X=-8,Y=120}" gives X "8" and Y "120"; a missing key gives an
-                                 ' empty string.
-                                 X = Regex.Match(Location, "X=\d+|X=-\d+").Value.Replace("X=", "").Replace("-", "")
-                                 Y = Regex.Match(Location, "Y=\d+|Y=-\d+").Value.Replace("Y=", "").Replace("-", "")
+                                 ' Only the first match is used and a position keeps its minus
+                                 ' sign, so "{X=-8,Y=120}" gives X "-8" and Y "120"; a size loses
+                                 ' it; a missing key gives an empty string.
+                                 X = Regex.Match(Location, "X=\d+|X=-\d+").Value.Replace("X=", "")
+                                 Y = Regex.Match(Location, "Y=\d+|Y=-\d+").Value.Replace("Y=", "")
                                  Width = Regex.Match(Size, "Width=\d+|Width=-\d+").Value.Replace("Width=", "").Replace("-", "")
                                  Height = Regex.Match(Size, "Height=\d+|Height=-\d+").Value.Replace("Height=", "").Replace("-", "")
 
@@ -429,6 +429,7 @@ Verify()
             Else
 
             ' The release notes are only fetched when the versions differ.
+            reader.Close()
             stream = wc.OpenRead(My.Settings.UpdateServer & "versioninfo.txt")
             reader = New StreamReader(stream)
             temp = reader.ReadToEnd()
@@ -438,7 +439,7 @@ Verify()
 
             End If
 
-            ' Only the last opened stream and reader are closed here.
+            ' The stream and reader opened last are closed here.
             stream.Close()
             reader.Close()
 
