@@ -35,6 +35,8 @@ Module ShellExtensionModule
     Public Sub RegisterShell()
         ' Registration is skipped when the XML file cannot be read or written.
         If SetShellLocation() = -1 Then
+            ' The skipped registration ends the program with a failing exit code.
+            Environment.ExitCode = 1
             Return
         End If
         If OSType.Is64BitOS() = True Then
@@ -55,7 +57,7 @@ Module ShellExtensionModule
     Public Function StartProcess(ByVal procName As String, ByVal procArgs As String, ByVal worDir As String, ByVal runasAdmin As Boolean) As Object
         Try
 
-            Dim cmdProcess As New Process
+            Using cmdProcess As New Process
             cmdProcess.StartInfo.FileName = procName
             cmdProcess.StartInfo.Arguments = procArgs
             cmdProcess.StartInfo.WorkingDirectory = worDir
@@ -68,6 +70,7 @@ Module ShellExtensionModule
             cmdProcess.Start()
             cmdProcess.WaitForExit()
             Return cmdProcess.ExitCode.ToString
+            End Using
 
         Catch exc As Exception
             MsgBox(exc.Message)
