@@ -57,7 +57,7 @@ Module ShellExtensionModule
     Public Function StartProcess(ByVal procName As String, ByVal procArgs As String, ByVal worDir As String, ByVal runasAdmin As Boolean) As Object
         Try
 
-            Using cmdProcess As New Process
+            Dim cmdProcess As New Process
             cmdProcess.StartInfo.FileName = procName
             cmdProcess.StartInfo.Arguments = procArgs
             cmdProcess.StartInfo.WorkingDirectory = worDir
@@ -69,8 +69,8 @@ Module ShellExtensionModule
             End If
             cmdProcess.Start()
             cmdProcess.WaitForExit()
-            Return cmdProcess.ExitCode.ToString
-            End Using
+            StartProcess = cmdProcess.ExitCode.ToString
+            cmdProcess.Dispose()
 
         Catch exc As Exception
             MsgBox(exc.Message)
