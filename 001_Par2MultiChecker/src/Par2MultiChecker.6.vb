@@ -551,9 +551,9 @@ NextCodeLineSkipping:
             End If
         Next
         If splitedFilesList.Items.Count > 0 Then
-            ' join_result is reset for each set, so a skip in the last set suppresses the
-            ' completion message.
-            If join_result = "" Then
+            ' join_result and join_error are reset for each set, so a skip or a join error in the
+            ' last set suppresses the completion message.
+            If join_result = "" And join_error = "" Then
                 ProgressBar_Progress.Value = ProgressBar_Progress.Maximum
                 SetProgressBarTask(Me.Handle, ThumbnailProgressState.Normal)
                 Label_Percent.Text = "100%"
@@ -569,7 +569,6 @@ NextCodeLineSkipping:
     Private Sub JoinProcess(ByVal outputfile As String)
 
         Dim sourcefile As FileStream
-        Dim outputbuffer() As Byte
         Dim outputstring As String
         Dim i As Integer
 
@@ -582,14 +581,10 @@ NextCodeLineSkipping:
                     'Write bytes of each archive
                     sourcefile = New FileStream(joinList.Items(i).ToString, FileMode.Open, FileAccess.Read, FileShare.None)
                     Try
-                        ' Each part is read whole into one buffer, so memory use equals the size
-                        ' of the largest part.
-                        outputbuffer = New Byte(sourcefile.Length - 1) {}
-                        sourcefile.Read(outputbuffer, 0, outputbuffer.Length)
-                        ofile.Write(outputbuffer, 0, outputbuffer.Length)
+                        sourcefile.CopyTo(ofile)
                         ' Progress is set after part i is written, so with 4 parts (Maximum 4096)
-                        ' the last pass shows 3072, or 75%; 100% is only set once all sets finish.
-                        ProgressBar_Progress.Value = i * 1024
+                        ' the first pass shows 1024, or 25%, and the last 4096, or 100%.
+                        ProgressBar_Progress.Value = (i + 1) * 1024
                         SetProgressBarTask(Me.Handle, ThumbnailProgressState.Normal)
 
                     Finally
@@ -606,8 +601,9 @@ NextCodeLineSkipping:
 
             End Using
         Catch ex As Exception
-            ' On failure the partly written output stays on disk; the error text keeps the parts
+            ' On failure the partly written output is removed; the error text keeps the parts
             ' from being deleted.
+            If File.Exists(outputfile) Then File.Delete(outputfile)
             join_error = ex.Message
             Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewJoiningError))
             Par2ListView.Items(Par2ItemsNumber).SubItems(1).Text = "Join Error!"

@@ -76,7 +76,9 @@ Public Class ExtractTests
             Dim clean As String = MakeSplitSet(app, "clean", "movie.avi")
             Dim exists As String = MakeSplitSet(app, "exists", "movie.avi")
             File.WriteAllText(Path.Combine(app.Data, "exists", "movie.avi"), "old")
-            app.Queue(clean, exists)
+            Dim failed As String = MakeSplitSet(app, "failed", "movie.avi")
+            Directory.CreateDirectory(Path.Combine(app.Data, "failed", "movie.avi"))
+            app.Queue(clean, exists, failed)
             app.Run()
             Dim cleanDir As String = Path.Combine(app.Data, "clean")
             Assert.Equal(Joined("clean", "movie.avi"), File.ReadAllBytes(Path.Combine(cleanDir, "movie.avi")))
@@ -86,6 +88,9 @@ Public Class ExtractTests
             Assert.Equal("old", File.ReadAllText(Path.Combine(app.Data, "exists", "movie.avi")))
             Assert.Contains("Joining files was skipped: file already exists.", Details(app, 1))
             Assert.True(File.Exists(Path.Combine(app.Data, "exists", "movie.avi.001")))
+            ' A folder in the joined file's place makes the last set's join fail.
+            Assert.Equal("Join Error!", app.Status(2))
+            Assert.DoesNotContain("Join Complete.  ( Splited-Files )", Details(app, 2))
         End Using
     End Sub
 
