@@ -98,10 +98,10 @@ Partial Public Class Par2MultiChecker
             Par2ProcessInfo.Kill()
             Me.Done_Cancelled += 1
         End If
-        Par2ListView.SelectedItems(0).SubItems(1).Text = ("Skipped by User!")
+        Par2ListView.Items(Par2ItemsNumber).SubItems(1).Text = ("Skipped by User!")
         If KillProcess Then
-            Par2ListView.SelectedItems(0).ForeColor = Color.Red
-            Par2ListView.SelectedItems(0).ImageIndex = 13
+            Par2ListView.Items(Par2ItemsNumber).ForeColor = Color.Red
+            Par2ListView.Items(Par2ItemsNumber).ImageIndex = 13
             ' Tree nodes parallel the list rows by index, so Par2ItemsNumber addresses the same
             ' set in both.
             Par2TreeView.Nodes(Par2ItemsNumber).ForeColor = Color.Red
@@ -423,6 +423,9 @@ Partial Public Class Par2MultiChecker
         Dim foundpass As String = ""
 
         For Item2 As Integer = 0 To UnRARListBox.Items.Count - 1
+            ' Each archive starts with no password found and no retry.
+            bFound = False
+            _retrypass = False
             ' Archives are looked for in the folder of the current row's verification file, with
             ' quotes removed from the path.
             Dim sFilename As String = IO.Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text.Replace("""", "")) & "\" & UnRARListBox.Items(Item2).ToString
@@ -486,6 +489,12 @@ Partial Public Class Par2MultiChecker
                     d.UnPackAll(ExtractPath)
                 End If
 
+                ' A skip or cancel stops the unpacking in InProgress: an error, not an extraction.
+                If eDataIsAborted Or OperationSkipped Then
+                    ARCHIVE_ERROR = True
+                    ErrorsNum += 1
+                    Continue For
+                End If
                 IsRar = True
                 ExtractedRARCount += 1
                 Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewExtractingDone))
@@ -534,8 +543,8 @@ Partial Public Class Par2MultiChecker
 
 
     ''' <summary>
-    ''' Returns True on the first password whose unpack throws nothing, and counts that archive as
-    ''' extracted. Setting _retrypass makes InProgress show "Re-Extracting Files...".
+    ''' Returns True on the first password whose unpack throws nothing and is not skipped, and counts
+    ''' that archive as extracted. Setting _retrypass makes InProgress show "Re-Extracting Files...".
     ''' </summary>
     Public Function RetryPass(RARFile As String) As Boolean
 
@@ -564,6 +573,11 @@ Partial Public Class Par2MultiChecker
                     d.UnPackAll(ExtractPath & "\" & Path.GetFileNameWithoutExtension(ArchiveName))
                 ElseIf (RARJustAsIs) Then
                     d.UnPackAll(ExtractPath)
+                End If
+                If eDataIsAborted Or OperationSkipped Then
+                    ARCHIVE_ERROR = True
+                    ErrorsNum += 1
+                    Return False
                 End If
                 IsRar = True
                 ExtractedRARCount += 1

@@ -77,9 +77,9 @@ Partial Public Class Par2MultiChecker
 
             Dim RARCharacters As String = RARRenameExtractedFilesCharacters
 
-            ' Each "|"-separated piece is matched literally, not as a pattern. This runs after
-            ' spaces were collapsed, so it can leave double spaces.
-            For Each p As String In RARCharacters.Split(New [Char]() {"|"c})
+            ' Each "|"-separated piece is matched literally, not as a pattern; empty pieces are
+            ' dropped. This runs after spaces were collapsed, so it can leave double spaces.
+            For Each p As String In RARCharacters.Split(New [Char]() {"|"c}, StringSplitOptions.RemoveEmptyEntries)
                 NewFileName = NewFileName.Replace(p, " ")
             Next
 
@@ -160,8 +160,8 @@ Partial Public Class Par2MultiChecker
             Me.ExtractedFailedRARCount = 0
             Me.UnRARListBox.Items.Clear()
 
-            ' Only items whose column 5 reads exactly "OK" are extracted. Every exception in this
-            ' method is swallowed.
+            ' Only items whose column 5 reads exactly "OK" are extracted. An exception in this
+            ' method, such as an invalid auto-extract name list, is shown as a RAR error.
             If Par2ListView.Items(Par2ItemsNumber).SubItems(5).Text = "OK" Then
 
                 If RARAutoExtract = True Then
@@ -180,7 +180,9 @@ Partial Public Class Par2MultiChecker
                 End If
             End If
         Catch ex As Exception
-
+            ARCHIVE_ERROR = True
+            ArchiveCRCErrors = "RAR " & ex.Message & "!"
+            Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewCRCError))
         End Try
     End Sub
 
@@ -394,7 +396,9 @@ Partial Public Class Par2MultiChecker
 
             End If
         Catch ex As Exception
-
+            ARCHIVE_ERROR = True
+            ArchiveCRCErrors = "RAR " & ex.Message & "!"
+            Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewCRCError))
         End Try
     End Sub
 

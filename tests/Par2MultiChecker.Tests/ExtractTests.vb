@@ -315,6 +315,21 @@ Public Class ExtractTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub RarRenamesTheExtractedFilesWithNoCharactersToRemove()
+        Using app As New App()
+            Settings.CheckBox_RARExtraction_SamePath.Checked = True
+            Settings.CheckBox_RARExtraction_JustAsIs.Checked = True
+            Settings.TextBox_RARExtraction_UnwantedCharacters.Text = ""
+            Settings.CheckBox_RARExtraction_RenameExtractedFiles.Checked = True
+            app.Queue(MakeRarSet(app, "set", New Dictionary(Of String, String()) From {{"episode.rar", {"Show.Name.1.2.mkv", "extra.txt"}}}))
+            app.Run()
+            Assert.Equal("text of Show.Name.1.2.mkv", File.ReadAllText(Path.Combine(app.Data, "set", "Show Name 1.2.mkv")))
+            Assert.Equal("text of extra.txt", File.ReadAllText(Path.Combine(app.Data, "set", "extra.txt")))
+            Assert.Equal("Extracting Complete.", app.Status(0))
+        End Using
+    End Sub
+
     ''' <summary>Waits until the row's archive is being extracted, then pauses the extraction.</summary>
     Private Shared Sub PauseExtraction(ByVal app As App, ByVal row As Integer)
         Assert.True(App.RunUntil(Function()
@@ -329,6 +344,8 @@ Public Class ExtractTests
         Using app As New App()
             Settings.CheckBox_RARExtraction_SamePath.Checked = True
             Settings.CheckBox_RARExtraction_JustAsIs.Checked = True
+            Settings.CheckBox_Delete_RARArchives.Checked = True
+            Settings.CheckBox_Delete_Permanently.Checked = True
             Dim big As Byte() = RandomBytes("big", 64000000)
             Dim sets As New List(Of String)
             For Each folder As String In {"skipped", "stopped"}
@@ -348,6 +365,8 @@ Public Class ExtractTests
             For row As Integer = 0 To 1
                 Assert.Contains("Extracting skipped by user!", Details(app, row))
                 Assert.True(New FileInfo(Path.Combine(Path.GetDirectoryName(sets(row)), "big.bin")).Length < big.Length)
+                Assert.DoesNotContain("Extracting Complete.", Details(app, row))
+                Assert.True(File.Exists(Path.Combine(Path.GetDirectoryName(sets(row)), "big.rar")))
             Next
         End Using
     End Sub
