@@ -332,6 +332,7 @@ NextCodeLineSkipping:
         ZipListBox.Items.Clear()
         mergedfiles = ""
         joinList.Items.Clear()
+        splitedFilesList.Items.Clear()
         eData = ""
         eDataPar2 = ""
         eDataSlice = ""

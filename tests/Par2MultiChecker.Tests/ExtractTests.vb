@@ -73,7 +73,7 @@ Public Class ExtractTests
             Settings.CheckBox_Join_All.Checked = True
             Settings.CheckBox_Delete_SplitedFiles.Checked = True
             Settings.CheckBox_Delete_Permanently.Checked = True
-            Dim clean As String = MakeSplitSet(app, "clean", "movie.avi")
+            Dim clean As String = MakeSplitSet(app, "clean", "movie.avi", "song.mp3")
             Dim exists As String = MakeSplitSet(app, "exists", "movie.avi")
             File.WriteAllText(Path.Combine(app.Data, "exists", "movie.avi"), "old")
             Dim failed As String = MakeSplitSet(app, "failed", "movie.avi")
