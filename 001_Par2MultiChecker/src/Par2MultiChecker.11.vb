@@ -76,9 +76,9 @@ Partial Public Class Par2MultiChecker
 
                         ' The extension is stripped twice so volume names reduce to the set name.
                         ' For example, "movie.vol03+04.par2" becomes "movie.vol03+04" and then
-                        ' "movie". The match uses Contains, so any .par2 whose reduced name
-                        ' includes the set name is deleted.
-                        If Path.GetFileNameWithoutExtension(Path.GetFileNameWithoutExtension(foundFile)).ToLower.Contains(NewCleanedName) = True Then
+                        ' "movie". Only a .par2 whose reduced name equals the set name is deleted,
+                        ' so another set such as "movie2" keeps its files.
+                        If Path.GetFileNameWithoutExtension(Path.GetFileNameWithoutExtension(foundFile)).ToLower = NewCleanedName Then
                             My.Computer.FileSystem.DeleteFile(foundFile, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
                             DeletingFilesCount = DeletingFilesCount + 1
                         End If
@@ -89,7 +89,7 @@ Partial Public Class Par2MultiChecker
                     For Each foundFile As String In My.Computer.FileSystem.GetFiles( _
                         CurrentPath, FileIO.SearchOption.SearchTopLevelOnly, "*.par2")
 
-                        If Path.GetFileNameWithoutExtension(Path.GetFileNameWithoutExtension(foundFile)).ToLower.Contains(NewCleanedName) = True Then
+                        If Path.GetFileNameWithoutExtension(Path.GetFileNameWithoutExtension(foundFile)).ToLower = NewCleanedName Then
                             File.Delete(foundFile)
                             DeletingFilesCount = DeletingFilesCount + 1
                         End If
@@ -173,7 +173,7 @@ Partial Public Class Par2MultiChecker
 
 
                         If MyMatch.Success Then
-                            If Path.GetFileNameWithoutExtension(Path.GetFileNameWithoutExtension(foundFile)).ToLower.Contains(NewCleanedName) = True Then
+                            If Path.GetFileNameWithoutExtension(Path.GetFileNameWithoutExtension(foundFile)).ToLower = NewCleanedName Then
                                 My.Computer.FileSystem.DeleteFile(foundFile, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
                                 DeletingFilesCount = DeletingFilesCount + 1
                             End If
@@ -190,7 +190,7 @@ Partial Public Class Par2MultiChecker
 
 
                         If MyMatch.Success Then
-                            If Path.GetFileNameWithoutExtension(Path.GetFileNameWithoutExtension(foundFile)).ToLower.Contains(NewCleanedName) = True Then
+                            If Path.GetFileNameWithoutExtension(Path.GetFileNameWithoutExtension(foundFile)).ToLower = NewCleanedName Then
                                 File.Delete(foundFile)
                                 DeletingFilesCount = DeletingFilesCount + 1
                             End If

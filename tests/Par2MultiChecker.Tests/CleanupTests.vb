@@ -112,6 +112,22 @@ Public Class CleanupTests
     End Sub
 
     <Fact>
+    Public Sub DeletingASetsPAR2FilesKeepsThoseOfASetWhoseNameHoldsItsName()
+        Using app As New App()
+            Dim par2 As String = app.MakeSet("two", "show")
+            Dim dir As String = Path.GetDirectoryName(par2)
+            Par2Create(dir, "show2", "a.bin")
+            Dim kept As String() = {"a.bin", "b.dat"}.Concat(Names(dir).Where(Function(f) f.StartsWith("show2"))).OrderBy(Function(f) f, StringComparer.Ordinal).ToArray()
+            Settings.CheckBox_Delete_PAR2Files.Checked = True
+            Settings.CheckBox_Delete_PAR2VolFiles.Checked = True
+            Settings.CheckBox_Delete_Permanently.Checked = True
+            app.Queue(par2)
+            app.Run()
+            Assert.Equal(kept, Names(dir))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheZipOptionAloneDeletesTheExtractedZip()
         Using app As New App()
             Dim par2 As String = ExtractTests.MakeZipSet(app, "zip", "pack.zip", Nothing, "inzip.txt")
