@@ -139,7 +139,7 @@ Partial Public Class Par2MultiChecker
                         ' This matches "vol" plus digits preceded by a separator, ignoring case.
                         ' For example, "movie.vol07+08.par2" and "movie_VOL1.par2" match, while
                         ' "movie.par2" does not.
-                        Dim MyMatch As Match = Regex.Match(element, ".[v]ol\d+|\s+[v]ol\d+|_[v]ol\d+|-[v]ol\d+", RegexOptions.IgnoreCase)
+                        Dim MyMatch As Match = Regex.Match(element, "\.[v]ol\d+|\s+[v]ol\d+|_[v]ol\d+|-[v]ol\d+", RegexOptions.IgnoreCase)
                         If MyMatch.Success Then
                             My.Computer.FileSystem.DeleteFile(CurrentPathFolder & "\" & element, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
                             DeletingFilesCount = DeletingFilesCount + 1
@@ -147,7 +147,7 @@ Partial Public Class Par2MultiChecker
                     Next
                 Else
                     For Each element As String In ListBoxPar2.Items
-                        Dim MyMatch As Match = Regex.Match(element, ".[v]ol\d+|\s+[v]ol\d+|_[v]ol\d+|-[v]ol\d+", RegexOptions.IgnoreCase)
+                        Dim MyMatch As Match = Regex.Match(element, "\.[v]ol\d+|\s+[v]ol\d+|_[v]ol\d+|-[v]ol\d+", RegexOptions.IgnoreCase)
                         If MyMatch.Success Then
                             File.Delete(CurrentPathFolder & "\" & element)
                             DeletingFilesCount = DeletingFilesCount + 1
@@ -167,9 +167,9 @@ Partial Public Class Par2MultiChecker
                     For Each foundFile As String In My.Computer.FileSystem.GetFiles( _
                                 CurrentPathFolder, FileIO.SearchOption.SearchTopLevelOnly, "*.par2")
 
-                        ' The pattern is tested against the full path, and the file must also pass
+                        ' The pattern is tested against the file name, and the file must also pass
                         ' the set-name check below.
-                        Dim MyMatch As Match = Regex.Match(foundFile, ".[v]ol\d+|\s+[v]ol\d+|_[v]ol\d+|-[v]ol\d+", RegexOptions.IgnoreCase)
+                        Dim MyMatch As Match = Regex.Match(Path.GetFileName(foundFile), "\.[v]ol\d+|\s+[v]ol\d+|_[v]ol\d+|-[v]ol\d+", RegexOptions.IgnoreCase)
 
 
                         If MyMatch.Success Then
@@ -186,7 +186,7 @@ Partial Public Class Par2MultiChecker
                     For Each foundFile As String In My.Computer.FileSystem.GetFiles( _
                                 CurrentPathFolder, FileIO.SearchOption.SearchTopLevelOnly, "*.par2")
 
-                        Dim MyMatch As Match = Regex.Match(foundFile, ".[v]ol\d+|\s+[v]ol\d+|_[v]ol\d+|-[v]ol\d+", RegexOptions.IgnoreCase)
+                        Dim MyMatch As Match = Regex.Match(Path.GetFileName(foundFile), "\.[v]ol\d+|\s+[v]ol\d+|_[v]ol\d+|-[v]ol\d+", RegexOptions.IgnoreCase)
 
 
                         If MyMatch.Success Then
