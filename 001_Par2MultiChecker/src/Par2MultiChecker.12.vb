@@ -35,7 +35,7 @@ Partial Public Class Par2MultiChecker
     Public Function GetFileSize(ByVal FilePath As String) As Long
         Dim s As New IO.FileInfo(FilePath)
         Dim i As Long = s.Length
-        Return FormatSize(i)
+        Return i
     End Function
 
     ''' <summary>

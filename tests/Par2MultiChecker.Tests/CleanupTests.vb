@@ -147,6 +147,7 @@ Public Class CleanupTests
         Using app As New App()
             Dim dir As String = Path.GetDirectoryName(app.MakeSet("My_Show~S01E01.hdtv_LOL", "show"))
             Dim renamed As String = Path.Combine(app.Data, "My Show S01E01.HDTV-LOL  " & app.Form.GetFolderSize(dir))
+            Assert.Equal(New FileInfo(Path.Combine(dir, "a.bin")).Length, app.Form.GetFileSize(Path.Combine(dir, "a.bin")))
             Directory.CreateDirectory(Path.Combine(app.Data, "Par2MultiChecker"))
             File.WriteAllText(Path.Combine(app.Data, "Par2MultiChecker", "GroupsName.txt"), "DIMENSION;LOL;")
             Settings.LoadGroupsName()
