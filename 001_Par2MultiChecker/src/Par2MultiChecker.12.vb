@@ -266,7 +266,7 @@ Partial Public Class Par2MultiChecker
                 ' Sub-item 2 must point at the par2 file inside the renamed folder, because the
                 ' duplicate check and the context menu read the path from it.
                 Me.Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text = _
-                    (par2Folder.Replace(oldFolderName, FolderRenamed) & "  " & DirSize & "\" & par2File)
+                    (Path.Combine(Path.GetDirectoryName(par2Folder), FolderRenamed) & "  " & DirSize & "\" & par2File)
 
 
                 ' Changing the item text to new folder name.
