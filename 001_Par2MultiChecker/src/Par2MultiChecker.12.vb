@@ -263,18 +263,21 @@ Partial Public Class Par2MultiChecker
                 ' Renaming folder
                 My.Computer.FileSystem.RenameDirectory(par2Folder, (FolderRenamed & "  " & DirSize))
 
-                ' Sub-item 2 must point at the par2 file inside the renamed folder, because the
-                ' duplicate check and the context menu read the path from it.
-                Me.Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text = _
-                    (Path.Combine(Path.GetDirectoryName(par2Folder), FolderRenamed) & "  " & DirSize & "\" & par2File)
+                ' This runs on the worker thread, so the list items are changed through Invoke.
+                Me.Par2ListView.Invoke(New MethodInvoker(Sub()
+                    ' Sub-item 2 must point at the par2 file inside the renamed folder, because the
+                    ' duplicate check and the context menu read the path from it.
+                    Me.Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text = _
+                        (Path.Combine(Path.GetDirectoryName(par2Folder), FolderRenamed) & "  " & DirSize & "\" & par2File)
 
 
-                ' Changing the item text to new folder name.
-                If Me.ContextMenu_ShowFolderFileName.Checked Then
-                    Me.Par2ListView.Items(Par2ItemsNumber).Text = (FolderRenamed & "  " & DirSize & "\" & par2File)
-                End If
+                    ' Changing the item text to new folder name.
+                    If Me.ContextMenu_ShowFolderFileName.Checked Then
+                        Me.Par2ListView.Items(Par2ItemsNumber).Text = (FolderRenamed & "  " & DirSize & "\" & par2File)
+                    End If
 
-                Me.Par2ListView.Items(Par2ItemsNumber).SubItems(1).Text = "Folder Renamed."
+                    Me.Par2ListView.Items(Par2ItemsNumber).SubItems(1).Text = "Folder Renamed."
+                End Sub))
 
                 ' Tree updates are marshalled to the UI thread. Invoke waits for the handler, so
                 ' FolderRenamed, DirSize and Par2ItemsNumber still hold this entry's values when
@@ -291,7 +294,7 @@ Partial Public Class Par2MultiChecker
                     Me.ErrorRenaming = "Error while renaming folder: " & ex.Message
                 End If
 
-                Me.Par2ListView.Items(Par2ItemsNumber).SubItems(1).Text = "Error while renaming folder!"
+                Me.Par2ListView.Invoke(New MethodInvoker(Sub() Me.Par2ListView.Items(Par2ItemsNumber).SubItems(1).Text = "Error while renaming folder!"))
 
                 Me.Par2TreeView.Invoke(New MethodInvoker(AddressOf RenamingFoldersCompletedWithError))
 
