@@ -400,7 +400,9 @@ Partial Public Class Par2MultiChecker
                         Par2ListView.Items(i).SubItems(4).Text = "Duplicated Folder!"
                         Par2ListView.Items(ii).SubItems(4).Text = "Duplicated Folder!"
                     End If
-                Else
+                ElseIf i = 0 Then
+                    ' An entry's color is reset only in its pair with item 0, its first pair, so no
+                    ' later pair with another folder undoes a duplicate mark.
                     If Par2ListView.Items(ii).ForeColor <> Color.Red Then
                         If Par2ListView.Items(ii).ForeColor <> Color.Green Then
                             If Par2ListView.Items(ii).ForeColor <> Color.BlueViolet Then
