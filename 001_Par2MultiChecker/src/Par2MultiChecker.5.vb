@@ -72,8 +72,8 @@ Partial Public Class Par2MultiChecker
                     For Each MyCollection As String In My.Computer.FileSystem.GetFiles(DroppedItem, FileIO.SearchOption.SearchTopLevelOnly, "*.*")
                         If MyCollection.ToLower.EndsWith(".par2") Then
                             ' "\b" makes these whole-word matches, so "subsequent" or "volume" do
-                            ' not exclude a file.
-                            If Not Regex.IsMatch(MyCollection, "\b(vol\d+|sample|subs)\b", RegexOptions.IgnoreCase) Then
+                            ' not exclude a file. Underscores become spaces, so "movie_sample" does.
+                            If Not Regex.IsMatch(MyCollection.Replace("_", " "), "\b(vol\d+|sample|subs)\b", RegexOptions.IgnoreCase) Then
                                 ' This is the duplicate guard. A file is skipped when any queued
                                 ' path already starts with its own directory, base name and a dot.
                                 If Not FindMySpecificString((Path.GetDirectoryName(MyCollection) & "\" & Path.GetFileNameWithoutExtension(MyCollection)).Replace("\\", "\")) Then
@@ -95,7 +95,7 @@ Partial Public Class Par2MultiChecker
                     Next
                 ElseIf Not My.Computer.FileSystem.DirectoryExists(DroppedItem) Then
                     If DroppedItem.ToLower.EndsWith(".par2") Then
-                        If Not Regex.IsMatch(DroppedItem, "\b(vol\d+|sample|subs)\b", RegexOptions.IgnoreCase) Then
+                        If Not Regex.IsMatch(DroppedItem.Replace("_", " "), "\b(vol\d+|sample|subs)\b", RegexOptions.IgnoreCase) Then
                             If Not FindMySpecificString((Path.GetDirectoryName(DroppedItem) & "\" & Path.GetFileNameWithoutExtension(DroppedItem)).Replace("\\", "\")) Then
                                 ListBoxPar2Draged.Items.Add(DroppedItem)
                             End If
@@ -119,7 +119,7 @@ Partial Public Class Par2MultiChecker
                             If MyCollection.ToLower.EndsWith(".par2") Then
                                 ' Unlike the first pass, "vol" names are allowed here. This lets a
                                 ' set that has only volume files still contribute one entry.
-                                If Not Regex.IsMatch(MyCollection, "\b(sample|subs)\b", RegexOptions.IgnoreCase) Then
+                                If Not Regex.IsMatch(MyCollection.Replace("_", " "), "\b(sample|subs)\b", RegexOptions.IgnoreCase) Then
                                     ' Stripping two extensions makes every volume file share its
                                     ' set's key. For example, "movie.vol01+02.par2" becomes
                                     ' "movie", so it is skipped when movie.par2 or an earlier
@@ -140,7 +140,7 @@ Partial Public Class Par2MultiChecker
                         Next
                     ElseIf Not My.Computer.FileSystem.DirectoryExists(DroppedItem) Then
                         If DroppedItem.ToLower.EndsWith(".par2") Then
-                            If Not Regex.IsMatch(DroppedItem, "\b(sample|subs)\b", RegexOptions.IgnoreCase) Then
+                            If Not Regex.IsMatch(DroppedItem.Replace("_", " "), "\b(sample|subs)\b", RegexOptions.IgnoreCase) Then
                                 If Not FindMySpecificString((Path.GetDirectoryName(DroppedItem) & "\" & Path.GetFileNameWithoutExtension(Path.GetFileNameWithoutExtension(DroppedItem))).Replace("\\", "\")) Then
                                     ListBoxPar2Draged.Items.Add(DroppedItem)
                                 End If
