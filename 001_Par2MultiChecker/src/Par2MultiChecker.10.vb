@@ -59,10 +59,12 @@ Partial Public Class Par2MultiChecker
                         ' Selects the list row at the node's index only when it is the same item.
                         ' The names are compared because tree and list are paired purely by
                         ' position. A detail line under a node is paired with no row.
-                        If selectedNode.Parent Is Nothing AndAlso Par2TreeView.SelectedNode.Text = Par2ListView.Items(selectedNode.Index).Text Then
-                            Par2ListView.Items(selectedNode.Index).Selected = True
-                        ElseIf selectedNode.Parent Is Nothing Then
-                            Par2ListView.Items(selectedNode.Index).Selected = False
+                        If selectedNode.Parent Is Nothing Then
+                            If Par2TreeView.SelectedNode.Text = Par2ListView.Items(selectedNode.Index).Text Then
+                                Par2ListView.Items(selectedNode.Index).Selected = True
+                            Else
+                                Par2ListView.Items(selectedNode.Index).Selected = False
+                            End If
                         End If
                     End If
                     ' The menu is shown only when a node is under the cursor, and that node is

@@ -557,7 +557,8 @@ Partial Public Class Par2MultiChecker
         On Error Resume Next
 
         ' The form's controls and the add step are handed to the form's thread through Invoke.
-        Me.Invoke(New Action(Of Control, String)(Sub(c, text) c.Text = text), Label_Status, "Searching for files in Subfolders... ( Press Esc to Cancel )")
+        Dim SetText As New Action(Of Control, String)(Sub(c, text) c.Text = text)
+        Me.Invoke(SetText, Label_Status, "Searching for files in Subfolders... ( Press Esc to Cancel )")
 
         'This event handler is where the time-consuming work is done.
 
@@ -596,7 +597,7 @@ Partial Public Class Par2MultiChecker
 
         Else
 
-            Me.Invoke(New Action(Of Control, String)(Sub(c, text) c.Text = text), Label_Status, "Adding supported files...")
+            Me.Invoke(SetText, Label_Status, "Adding supported files...")
 
             Me.Invoke(New MethodInvoker(AddressOf DragDropFiles))
 
