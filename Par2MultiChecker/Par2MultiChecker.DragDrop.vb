@@ -1,7 +1,6 @@
 Imports System.ComponentModel
 Imports System.IO
 Imports System.Text.RegularExpressions
-Imports Unzip
 Imports System.Runtime.InteropServices
 Imports System.Security.Cryptography
 Imports System.Reflection

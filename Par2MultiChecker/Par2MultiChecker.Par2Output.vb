@@ -1,17 +1,10 @@
-Imports Par2MultiChecker.ListViewItemComparer
 Imports System.IO
 Imports System.Text.RegularExpressions
 Imports System.Reflection
 Imports System.Runtime.InteropServices
-Imports Par2MultiChecker.CSVConvert
 Imports System.Runtime.Serialization.Formatters.Binary
-Imports Par2MultiChecker.TableStorage
 Imports Microsoft.Win32
-Imports Par2MultiChecker.DirectoryInfoExtension
-Imports Par2MultiChecker.IniFiles
 Imports System.Runtime.InteropServices.Marshal
-Imports Par2MultiChecker.ExplorerSort.SortableListView
-Imports Organizer = Par2MultiChecker.Organizer
 Imports System.Management
 Imports Par2MultiChecker.My
 

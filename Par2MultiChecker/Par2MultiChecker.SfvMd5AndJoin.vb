@@ -1,6 +1,3 @@
-Imports drasanor = drasanorCode
-Imports Par2MultiChecker.ModernContextMenu
-Imports drasanorTools.BasicAESEnDecryption
 Imports System.Management
 Imports System.IO
 Imports Microsoft.Win32
@@ -12,11 +9,8 @@ Imports System.Security.AccessControl
 Imports System.Security.Permissions
 Imports System.Security.Principal
 Imports Par2MultiChecker.WinTaskbar.Controls
-Imports Par2MultiChecker.WinTaskbar.Enums
-Imports Par2MultiChecker.Classes.Windows7.Taskbar
 Imports System.Windows.Forms
 Imports System.Drawing
-Imports Par2MultiChecker.Commons_ClassModule
 
 
 Partial Public Class Par2MultiChecker
