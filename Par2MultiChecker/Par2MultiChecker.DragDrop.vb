@@ -53,9 +53,9 @@ Partial Public Class Par2MultiChecker
         If MainDropVolSampleSub Then
             For Each DroppedItem As String In ListBoxDropped.Items
                 If My.Computer.FileSystem.DirectoryExists(DroppedItem) Then
-                    For Each MyCollection As String In My.Computer.FileSystem.GetFiles(DroppedItem, FileIO.SearchOption.SearchTopLevelOnly, "*.*")
-                        If MyCollection.ToLower.EndsWith(".par2") Or MyCollection.ToLower.EndsWith(".sfv") Or MyCollection.ToLower.EndsWith(".md5") Then
-                            ListBoxPar2Draged.Items.Add(MyCollection)
+                    For Each FolderFile As String In My.Computer.FileSystem.GetFiles(DroppedItem, FileIO.SearchOption.SearchTopLevelOnly, "*.*")
+                        If FolderFile.ToLower.EndsWith(".par2") Or FolderFile.ToLower.EndsWith(".sfv") Or FolderFile.ToLower.EndsWith(".md5") Then
+                            ListBoxPar2Draged.Items.Add(FolderFile)
                         End If
                     Next
                 ElseIf Not My.Computer.FileSystem.DirectoryExists(DroppedItem) Then
@@ -68,15 +68,15 @@ Partial Public Class Par2MultiChecker
         Else
             For Each DroppedItem As String In ListBoxDropped.Items
                 If My.Computer.FileSystem.DirectoryExists(DroppedItem) Then
-                    For Each MyCollection As String In My.Computer.FileSystem.GetFiles(DroppedItem, FileIO.SearchOption.SearchTopLevelOnly, "*.*")
-                        If MyCollection.ToLower.EndsWith(".par2") Then
+                    For Each FolderFile As String In My.Computer.FileSystem.GetFiles(DroppedItem, FileIO.SearchOption.SearchTopLevelOnly, "*.*")
+                        If FolderFile.ToLower.EndsWith(".par2") Then
                             ' "\b" makes these whole-word matches, so "subsequent" or "volume" do
                             ' not exclude a file. Underscores become spaces, so "movie_sample" does.
-                            If Not Regex.IsMatch(MyCollection.Replace("_", " "), "\b(vol\d+|sample|subs)\b", RegexOptions.IgnoreCase) Then
+                            If Not Regex.IsMatch(FolderFile.Replace("_", " "), "\b(vol\d+|sample|subs)\b", RegexOptions.IgnoreCase) Then
                                 ' This is the duplicate guard. A file is skipped when any queued
                                 ' path already starts with its own directory, base name and a dot.
-                                If Not FindMySpecificString((Path.GetDirectoryName(MyCollection) & "\" & Path.GetFileNameWithoutExtension(MyCollection)).Replace("\\", "\")) Then
-                                    ListBoxPar2Draged.Items.Add(MyCollection)
+                                If Not FindMySpecificString((Path.GetDirectoryName(FolderFile) & "\" & Path.GetFileNameWithoutExtension(FolderFile)).Replace("\\", "\")) Then
+                                    ListBoxPar2Draged.Items.Add(FolderFile)
                                 End If
                             End If
                             If MainDropSubFiles Then
@@ -84,9 +84,9 @@ Partial Public Class Par2MultiChecker
                                 ' "\b" would not separate "movie_sample". This pass also admits
                                 ' "subs" files. A file that passed the first filter is not added
                                 ' twice because its key is already queued.
-                                If Not Regex.IsMatch(MyCollection.Replace("_", " "), "\b(vol\d+|sample)\b", RegexOptions.IgnoreCase) Then
-                                    If Not FindMySpecificString((Path.GetDirectoryName(MyCollection) & "\" & Path.GetFileNameWithoutExtension(MyCollection)).Replace("\\", "\")) Then
-                                        ListBoxPar2Draged.Items.Add(MyCollection)
+                                If Not Regex.IsMatch(FolderFile.Replace("_", " "), "\b(vol\d+|sample)\b", RegexOptions.IgnoreCase) Then
+                                    If Not FindMySpecificString((Path.GetDirectoryName(FolderFile) & "\" & Path.GetFileNameWithoutExtension(FolderFile)).Replace("\\", "\")) Then
+                                        ListBoxPar2Draged.Items.Add(FolderFile)
                                     End If
                                 End If
                             End If
@@ -114,24 +114,24 @@ Partial Public Class Par2MultiChecker
             If IsAnyDirs = True Then
                 For Each DroppedItem As String In ListBoxDropped.Items
                     If My.Computer.FileSystem.DirectoryExists(DroppedItem) Then
-                        For Each MyCollection As String In My.Computer.FileSystem.GetFiles(DroppedItem, FileIO.SearchOption.SearchTopLevelOnly, "*.*")
-                            If MyCollection.ToLower.EndsWith(".par2") Then
+                        For Each FolderFile As String In My.Computer.FileSystem.GetFiles(DroppedItem, FileIO.SearchOption.SearchTopLevelOnly, "*.*")
+                            If FolderFile.ToLower.EndsWith(".par2") Then
                                 ' Unlike the first pass, "vol" names are allowed here. This lets a
                                 ' set that has only volume files still contribute one entry.
-                                If Not Regex.IsMatch(MyCollection.Replace("_", " "), "\b(sample|subs)\b", RegexOptions.IgnoreCase) Then
+                                If Not Regex.IsMatch(FolderFile.Replace("_", " "), "\b(sample|subs)\b", RegexOptions.IgnoreCase) Then
                                     ' Stripping two extensions makes every volume file share its
                                     ' set's key. For example, "movie.vol01+02.par2" becomes
                                     ' "movie", so it is skipped when movie.par2 or an earlier
                                     ' volume of the same set is already queued. Only the first
                                     ' file of a set is kept.
-                                    If Not FindMySpecificString((Path.GetDirectoryName(MyCollection) & "\" & Path.GetFileNameWithoutExtension(Path.GetFileNameWithoutExtension(MyCollection))).Replace("\\", "\")) Then
-                                        ListBoxPar2Draged.Items.Add(MyCollection)
+                                    If Not FindMySpecificString((Path.GetDirectoryName(FolderFile) & "\" & Path.GetFileNameWithoutExtension(Path.GetFileNameWithoutExtension(FolderFile))).Replace("\\", "\")) Then
+                                        ListBoxPar2Draged.Items.Add(FolderFile)
                                     End If
                                 End If
                                 If MainDropSubFiles Then
-                                    If Not Regex.IsMatch(MyCollection.Replace("_", " "), "\b(vol\d+|sample)\b", RegexOptions.IgnoreCase) Then
-                                        If Not FindMySpecificString((Path.GetDirectoryName(MyCollection) & "\" & Path.GetFileNameWithoutExtension(MyCollection)).Replace("\\", "\")) Then
-                                            ListBoxPar2Draged.Items.Add(MyCollection)
+                                    If Not Regex.IsMatch(FolderFile.Replace("_", " "), "\b(vol\d+|sample)\b", RegexOptions.IgnoreCase) Then
+                                        If Not FindMySpecificString((Path.GetDirectoryName(FolderFile) & "\" & Path.GetFileNameWithoutExtension(FolderFile)).Replace("\\", "\")) Then
+                                            ListBoxPar2Draged.Items.Add(FolderFile)
                                         End If
                                     End If
                                 End If
@@ -162,17 +162,17 @@ Partial Public Class Par2MultiChecker
             If MainDropSFVMD5Files Then
                 For Each DroppedItem As String In ListBoxDropped.Items
                     If My.Computer.FileSystem.DirectoryExists(DroppedItem) Then
-                        For Each MyCollection As String In My.Computer.FileSystem.GetFiles(DroppedItem, FileIO.SearchOption.SearchTopLevelOnly, "*.*")
-                            If MyCollection.ToLower.EndsWith(".sfv") Then
-                                If Not Regex.IsMatch(MyCollection, "\b(vol\d+|sample|subs)\b", RegexOptions.IgnoreCase) Then
-                                    If Not FindMySpecificString((Path.GetDirectoryName(MyCollection) & "\" & Path.GetFileNameWithoutExtension(MyCollection)).Replace("\\", "\")) Then
-                                        ListBoxPar2Draged.Items.Add(MyCollection)
+                        For Each FolderFile As String In My.Computer.FileSystem.GetFiles(DroppedItem, FileIO.SearchOption.SearchTopLevelOnly, "*.*")
+                            If FolderFile.ToLower.EndsWith(".sfv") Then
+                                If Not Regex.IsMatch(FolderFile, "\b(vol\d+|sample|subs)\b", RegexOptions.IgnoreCase) Then
+                                    If Not FindMySpecificString((Path.GetDirectoryName(FolderFile) & "\" & Path.GetFileNameWithoutExtension(FolderFile)).Replace("\\", "\")) Then
+                                        ListBoxPar2Draged.Items.Add(FolderFile)
                                     End If
                                 End If
                                 If MainDropSubFiles Then
-                                    If Not Regex.IsMatch(MyCollection.Replace("_", " "), "\b(vol\d+|sample)\b", RegexOptions.IgnoreCase) Then
-                                        If Not FindMySpecificString((Path.GetDirectoryName(MyCollection) & "\" & Path.GetFileNameWithoutExtension(MyCollection)).Replace("\\", "\")) Then
-                                            ListBoxPar2Draged.Items.Add(MyCollection)
+                                    If Not Regex.IsMatch(FolderFile.Replace("_", " "), "\b(vol\d+|sample)\b", RegexOptions.IgnoreCase) Then
+                                        If Not FindMySpecificString((Path.GetDirectoryName(FolderFile) & "\" & Path.GetFileNameWithoutExtension(FolderFile)).Replace("\\", "\")) Then
+                                            ListBoxPar2Draged.Items.Add(FolderFile)
                                         End If
                                     End If
                                 End If
@@ -197,17 +197,17 @@ Partial Public Class Par2MultiChecker
                 Next
                 For Each DroppedItem As String In ListBoxDropped.Items
                     If My.Computer.FileSystem.DirectoryExists(DroppedItem) Then
-                        For Each MyCollection As String In My.Computer.FileSystem.GetFiles(DroppedItem, FileIO.SearchOption.SearchTopLevelOnly, "*.*")
-                            If MyCollection.ToLower.EndsWith(".md5") Then
-                                If Not Regex.IsMatch(MyCollection, "\b(vol\d+|sample|subs)\b", RegexOptions.IgnoreCase) Then
-                                    If Not FindMySpecificString((Path.GetDirectoryName(MyCollection) & "\" & Path.GetFileNameWithoutExtension(MyCollection)).Replace("\\", "\")) Then
-                                        ListBoxPar2Draged.Items.Add(MyCollection)
+                        For Each FolderFile As String In My.Computer.FileSystem.GetFiles(DroppedItem, FileIO.SearchOption.SearchTopLevelOnly, "*.*")
+                            If FolderFile.ToLower.EndsWith(".md5") Then
+                                If Not Regex.IsMatch(FolderFile, "\b(vol\d+|sample|subs)\b", RegexOptions.IgnoreCase) Then
+                                    If Not FindMySpecificString((Path.GetDirectoryName(FolderFile) & "\" & Path.GetFileNameWithoutExtension(FolderFile)).Replace("\\", "\")) Then
+                                        ListBoxPar2Draged.Items.Add(FolderFile)
                                     End If
                                 End If
                                 If MainDropSubFiles Then
-                                    If Not Regex.IsMatch(MyCollection.Replace("_", " "), "\b(vol\d+|sample)\b", RegexOptions.IgnoreCase) Then
-                                        If Not FindMySpecificString((Path.GetDirectoryName(MyCollection) & "\" & Path.GetFileNameWithoutExtension(MyCollection)).Replace("\\", "\")) Then
-                                            ListBoxPar2Draged.Items.Add(MyCollection)
+                                    If Not Regex.IsMatch(FolderFile.Replace("_", " "), "\b(vol\d+|sample)\b", RegexOptions.IgnoreCase) Then
+                                        If Not FindMySpecificString((Path.GetDirectoryName(FolderFile) & "\" & Path.GetFileNameWithoutExtension(FolderFile)).Replace("\\", "\")) Then
+                                            ListBoxPar2Draged.Items.Add(FolderFile)
                                         End If
                                     End If
                                 End If
@@ -304,8 +304,8 @@ Partial Public Class Par2MultiChecker
             ' The search looks at item text and subitems from index 0 and matches by prefix,
             ' ignoring case. Subitem 2 holds the full path, so a path already queued is found
             ' there.
-            Dim index As ListViewItem = Par2ListView.FindItemWithText(searchString, True, 0)
-            If Not index Is Nothing Then
+            Dim foundItem As ListViewItem = Par2ListView.FindItemWithText(searchString, True, 0)
+            If Not foundItem Is Nothing Then
                 found = True
             Else
                 found = False
