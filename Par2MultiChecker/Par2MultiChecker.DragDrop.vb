@@ -257,8 +257,7 @@ Partial Public Class Par2MultiChecker
                             ' A dropped entry that is neither a file nor a folder is treated as
                             ' several paths joined by ";". Empty pieces are dropped. For example,
                             ' "a.par2;;b.sfv" yields two entries.
-                            Dim files As String() = path.Split(";"c)
-                            For Each MyFile As String In files
+                            For Each MyFile As String In path.Split(";"c)
                                 If MyFile <> "" Then
                                     ListBoxDropped.Items.Add(MyFile)
                                 End If
