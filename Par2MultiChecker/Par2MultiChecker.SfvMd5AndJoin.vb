@@ -130,13 +130,13 @@ NextCodeLineSkipping:
                 ' This match ignores case and leaves out Found, Good and Useless, while the
                 ' counting matches above are case-sensitive, so a Found line is counted complete
                 ' but never listed here.
-                Dim Archives As Match = System.Text.RegularExpressions.Regex.Match(e.Data, "\s+(Missing|Broken|Misnamed|Complete|Damaged)\s+[:]\s+", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
-                If Archives.Success Then
+                Dim archiveStatus As Match = System.Text.RegularExpressions.Regex.Match(e.Data, "\s+(Missing|Broken|Misnamed|Complete|Damaged)\s+[:]\s+", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                If archiveStatus.Success Then
                     If Not eDataFinal.ToLower.EndsWith(".par2") Then
                         ListBoxArchives.Items.Add(eDataFinal)
                         ' The entry keeps the matched status text, e.g. " Complete : " followed by
                         ' " - file.r00".
-                        ListBoxArchivesSmartExtractions.Items.Add(Archives.Value & " - " & eDataFinal)
+                        ListBoxArchivesSmartExtractions.Items.Add(archiveStatus.Value & " - " & eDataFinal)
                     End If
                 End If
 
@@ -146,8 +146,8 @@ NextCodeLineSkipping:
 
                 Try
 
-                    Dim currentcount As Match = System.Text.RegularExpressions.Regex.Match(e.Data, "\s+(Missing|Broken|Misnamed|Complete|Damaged)\s+[:]\s+", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
-                    If currentcount.Success Then
+                    Dim statusMatch As Match = System.Text.RegularExpressions.Regex.Match(e.Data, "\s+(Missing|Broken|Misnamed|Complete|Damaged)\s+[:]\s+", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                    If statusMatch.Success Then
                         Label_Percent.Text = Format(Val(eData_SFV_MD5_ProgressFiles) / Val(eDataInputSliceCount), "#0%")
                     End If
 
@@ -391,48 +391,48 @@ NextCodeLineSkipping:
     ''' via "movie.avi."; an empty name returns False.
     ''' </summary>
     Private Function FindMySpecificString_SplitedFiles(ByVal searchString As String, ByVal lbox As ListBox) As Boolean
-        Dim resultString As Boolean = False
-        Dim resultStringIndex As Integer
+        Dim found As Boolean = False
+        Dim index As Integer
         If searchString = String.Empty Then
-            Return resultString
+            Return found
         End If
-        resultStringIndex = lbox.FindString(searchString & ".")
-        If resultStringIndex <> -1 Then
-            resultString = True
+        index = lbox.FindString(searchString & ".")
+        If index <> -1 Then
+            found = True
         Else
-            resultString = False
+            found = False
         End If
-        Return resultString
+        Return found
     End Function
 
     Private Sub JoinFilesProcess()
 
 
         file_joined = False
-        Dim o6 As Integer
+        Dim i As Integer
 
         ' Keeps one first part per split set: an entry ending in 000 or 001 after any one
         ' character, whose base name is not listed yet.
-        For o6 = 0 To ListBoxArchives.Items.Count - 1
-            If FindMySpecificString_SplitedFiles(Path.GetFileNameWithoutExtension(ListBoxArchives.Items(o6).ToString), splitedFilesList) = False Then
-                If Regex.IsMatch(ListBoxArchives.Items(o6).ToString, "(.000|.001)$", RegexOptions.IgnoreCase) Then
-                    splitedFilesList.Items.Add(ListBoxArchives.Items(o6).ToString)
+        For i = 0 To ListBoxArchives.Items.Count - 1
+            If FindMySpecificString_SplitedFiles(Path.GetFileNameWithoutExtension(ListBoxArchives.Items(i).ToString), splitedFilesList) = False Then
+                If Regex.IsMatch(ListBoxArchives.Items(i).ToString, "(.000|.001)$", RegexOptions.IgnoreCase) Then
+                    splitedFilesList.Items.Add(ListBoxArchives.Items(i).ToString)
                 End If
             End If
         Next
 
-        For o6 = 0 To splitedFilesList.Items.Count - 1
+        For i = 0 To splitedFilesList.Items.Count - 1
 
             join_result = ""
             join_error = ""
             mergedfiles = ""
             joinList.Items.Clear()
 
-            Dim f As String = splitedFilesList.Items(o6).ToString
+            Dim f As String = splitedFilesList.Items(i).ToString
             Dim SplittedFile As String = Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text) & "\" & f
 
-            Dim FolderName As String = Path.GetDirectoryName(SplittedFile)
-            Dim FilesCollection As System.Collections.ObjectModel.ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetFiles(FolderName, FileIO.SearchOption.SearchTopLevelOnly, "*.*")
+            Dim FolderPath As String = Path.GetDirectoryName(SplittedFile)
+            Dim FilesCollection As System.Collections.ObjectModel.ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetFiles(FolderPath, FileIO.SearchOption.SearchTopLevelOnly, "*.*")
 
             For Each fname As String In FilesCollection.OrderBy(Function(n) n, StringComparer.OrdinalIgnoreCase)
                 ' Parts are top-level files with the same base name, ignoring case, and a numeric
@@ -463,7 +463,7 @@ NextCodeLineSkipping:
                         Dim i4Auto As Integer
 
                         ' Only the current split set's name is matched against the strings.
-                        For i4Auto = o6 To o6
+                        For i4Auto = i To i
                             Dim SplitedFilesname As String = Path.GetFileNameWithoutExtension(splitedFilesList.Items(i4Auto).ToString)
                             For Each AtoString As String In JoinSplitedFiles.AutoContains.Split("|"c)
                                 AtoString = AtoString.Trim
@@ -494,7 +494,7 @@ NextCodeLineSkipping:
                 file_joined = True
 
 
-                Dim splitedfile As String = splitedFilesList.Items(o6).ToString
+                Dim splitedfile As String = splitedFilesList.Items(i).ToString
                 Dim outputdir As String = Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text)
                 ' The other location is used only if it exists; otherwise output goes beside the
                 ' checksum file.
@@ -506,10 +506,10 @@ NextCodeLineSkipping:
 
                 ' Output name is the first part minus its numeric extension, e.g. movie.avi.001
                 ' becomes movie.avi.
-                Dim outputext As String = Path.GetFileNameWithoutExtension(splitedfile)
+                Dim outputname As String = Path.GetFileNameWithoutExtension(splitedfile)
 
 
-                mergedfiles = outputdir & "\" & outputext
+                mergedfiles = outputdir & "\" & outputname
 
 
                 If File.Exists(mergedfiles) Then
@@ -519,12 +519,12 @@ NextCodeLineSkipping:
                         Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewJoiningEachFileUpdateResult))
                         Continue For
                     ElseIf JoinSplitedFiles.JoinOverwrite = JoinSplitedFiles.JoinMethod.Rename Then
-                        Dim i0 As Integer = 1
+                        Dim suffixNumber As Integer = 1
                         Dim newtargetfile As String = mergedfiles
                         ' Tries movie_(1).avi, movie_(2).avi and so on until a free name is found.
                         Do Until File.Exists(newtargetfile) = False
-                            newtargetfile = outputdir & "\" & Path.GetFileNameWithoutExtension(mergedfiles) & "_(" & i0 & ")" & Path.GetExtension(mergedfiles)
-                            i0 = i0 + 1
+                            newtargetfile = outputdir & "\" & Path.GetFileNameWithoutExtension(mergedfiles) & "_(" & suffixNumber & ")" & Path.GetExtension(mergedfiles)
+                            suffixNumber = suffixNumber + 1
                         Loop
                         mergedfiles = newtargetfile
                     ElseIf JoinSplitedFiles.JoinOverwrite = JoinSplitedFiles.JoinMethod.Overwrite Then
@@ -609,28 +609,28 @@ NextCodeLineSkipping:
     Friend Sub TreeViewJoining()
         Par2ListView.Items(Par2ItemsNumber).SubItems(1).Text = "Joining Files..."
         Label_Status.Text = "Joining Files..."
-        Dim nodeSpecify As TreeNode = Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("Joining Files...  ( Splited-Files )")
-        nodeSpecify.ImageIndex = 8
+        Dim joinNode As TreeNode = Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("Joining Files...  ( Splited-Files )")
+        joinNode.ImageIndex = 8
         If MainExpandScrollDetails = True Then
-            nodeSpecify.EnsureVisible()
+            joinNode.EnsureVisible()
         End If
     End Sub
 
     Friend Sub TreeViewJoiningEachFile()
-        Dim nodeSpecify As TreeNode = Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add(Path.GetFileName(mergedfiles))
-        nodeSpecify.ImageIndex = 7
+        Dim joinNode As TreeNode = Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add(Path.GetFileName(mergedfiles))
+        joinNode.ImageIndex = 7
         If MainExpandScrollDetails = True Then
-            nodeSpecify.EnsureVisible()
+            joinNode.EnsureVisible()
         End If
     End Sub
 
     Friend Sub TreeViewJoiningComplete()
         Par2ListView.Items(Par2ItemsNumber).SubItems(1).Text = "Join Complete."
         Label_Status.Text = "Join Complete."
-        Dim nodeSpecify As TreeNode = Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("Join Complete.  ( Splited-Files )")
-        nodeSpecify.ImageIndex = 8
+        Dim joinNode As TreeNode = Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("Join Complete.  ( Splited-Files )")
+        joinNode.ImageIndex = 8
         If MainExpandScrollDetails = True Then
-            nodeSpecify.EnsureVisible()
+            joinNode.EnsureVisible()
         End If
     End Sub
 
