@@ -50,8 +50,7 @@ Partial Public Class Par2MultiChecker
                         ' division yields a non-finite value rather than an exception.
                         Dim MainPercent As Double = Val(eData_SFV_MD5_ProgressFiles) / Val(eDataInputSliceCount)
                         Dim PercentStr As String = Format(MainPercent, "#0%")
-                        Dim postPercent As String = ProgressCheck.Value
-                        Me.Text = Label_Progress.Text.Replace("Progress ", "").Replace(":", "-") & " " & PercentStr & " : " & postPercent & " - " & MeText
+                        Me.Text = Label_Progress.Text.Replace("Progress ", "").Replace(":", "-") & " " & PercentStr & " : " & ProgressCheck.Value & " - " & MeText
 
                         ProgressBar_Progress.Maximum = 100
                         ProgressBar_Progress.Value = Val(ProgressCheck.Value)
@@ -564,7 +563,6 @@ NextCodeLineSkipping:
     Private Sub JoinProcess(ByVal outputfile As String)
 
         Dim sourcefile As FileStream
-        Dim outputstring As String
         Dim i As Integer
 
 
@@ -589,8 +587,7 @@ NextCodeLineSkipping:
                         End If
                     End Try
                     'Just to be more user-friendly, I'll show the user the progress percentage:
-                    outputstring = Format(ProgressBar_Progress.Value / ProgressBar_Progress.Maximum, "#0%")
-                    Label_Percent.Text = outputstring
+                    Label_Percent.Text = Format(ProgressBar_Progress.Value / ProgressBar_Progress.Maximum, "#0%")
                     Me.Text = Label_Progress.Text.Replace("Progress ", "").Replace(":", "-") & " " & Label_Percent.Text & " Joining - " & MeText
                 Next
 
