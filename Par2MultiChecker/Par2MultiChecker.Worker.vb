@@ -21,9 +21,9 @@ End Sub
 Private Sub DeleteSplitedFilesAfterJoining()
 Try
 ' Any failure to resolve the drive also skips deletion.
-Dim driveLetter As String = My.Computer.FileSystem.GetParentPath(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text)
+Dim parentPath As String = My.Computer.FileSystem.GetParentPath(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text)
 Dim drive As DriveInfo
-drive = My.Computer.FileSystem.GetDriveInfo(driveLetter)
+drive = My.Computer.FileSystem.GetDriveInfo(parentPath)
 ' Files on optical media cannot be deleted, so nothing is tried there.
 If drive.DriveType = DriveType.CDRom Then Exit Sub
 Catch ex As Exception
@@ -117,19 +117,19 @@ If Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text.ToLower.EndsWith(".par2"
 ' With a single process, one "r" run both verifies and repairs. With two processes, a "v" run
 ' comes first and the "r" run follows only if the output handler set ReadyToRepair.
 If Use2Process = False AndAlso VerifyOnly = False Then
-Dim par2VerifyProcess As New Process
-par2VerifyProcess.StartInfo.FileName = My.Application.Info.DirectoryPath & "\par2multi.exe"
-par2VerifyProcess.StartInfo.Arguments = "r " & VerificationLevel & " /vd""" & (Par2HashFiles & strHexString).TrimEnd("\"c) & """ /vs7 /uo """ & Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text & """"
-par2VerifyProcess.StartInfo.WorkingDirectory = My.Application.Info.DirectoryPath
-par2VerifyProcess.StartInfo.RedirectStandardOutput = True
-par2VerifyProcess.StartInfo.UseShellExecute = False
-par2VerifyProcess.StartInfo.CreateNoWindow = True
-par2VerifyProcess.Start()
-AddHandler par2VerifyProcess.OutputDataReceived, AddressOf Par2OnOutputDataReceived
-par2VerifyProcess.BeginOutputReadLine()
-Par2ProcessInfo = par2VerifyProcess
+Dim par2VerifyRepairProcess As New Process
+par2VerifyRepairProcess.StartInfo.FileName = My.Application.Info.DirectoryPath & "\par2multi.exe"
+par2VerifyRepairProcess.StartInfo.Arguments = "r " & VerificationLevel & " /vd""" & (Par2HashFiles & strHexString).TrimEnd("\"c) & """ /vs7 /uo """ & Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text & """"
+par2VerifyRepairProcess.StartInfo.WorkingDirectory = My.Application.Info.DirectoryPath
+par2VerifyRepairProcess.StartInfo.RedirectStandardOutput = True
+par2VerifyRepairProcess.StartInfo.UseShellExecute = False
+par2VerifyRepairProcess.StartInfo.CreateNoWindow = True
+par2VerifyRepairProcess.Start()
+AddHandler par2VerifyRepairProcess.OutputDataReceived, AddressOf Par2OnOutputDataReceived
+par2VerifyRepairProcess.BeginOutputReadLine()
+Par2ProcessInfo = par2VerifyRepairProcess
 ' Blocks the worker until the tool exits, so the status and flags read below belong to this item.
-par2VerifyProcess.WaitForExit()
+par2VerifyRepairProcess.WaitForExit()
 ElseIf Use2Process = True AndAlso VerifyOnly = False Then
 Dim par2VerifyProcess As New Process
 par2VerifyProcess.StartInfo.FileName = My.Application.Info.DirectoryPath & "\par2multi.exe"
