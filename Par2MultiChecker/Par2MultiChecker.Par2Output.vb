@@ -59,9 +59,9 @@ Partial Public Class Par2MultiChecker
                         ' example, 250 of 1000 gives "25%". Before the slice count line arrives,
                         ' Val gives 0 and the Double division yields a non-finite result rather
                         ' than throwing.
-                        Dim ef = Format(Val(eDataSliceProgressPluser) / Val(eDataInputSliceCount), "#0%")
+                        Dim overallPercent = Format(Val(eDataSliceProgressPluser) / Val(eDataInputSliceCount), "#0%")
                         Text = Label_Progress.Text.Replace("Progress ", "").Replace(":", "-") & " " & _
-                     ef.ToString & " : " & rPercent.Value & " - " & MeText
+                     overallPercent & " : " & rPercent.Value & " - " & MeText
                         ProgressBar_Progress.Maximum = 100
                         ProgressBar_Progress.Value = Val(rPercent.Value)
                         SetProgressBarTask(Handle, WinTaskbar.Controls.ThumbnailProgressState.Normal)
@@ -170,12 +170,12 @@ Partial Public Class Par2MultiChecker
                 End If
 
                 'SmartExtraction ListBoxArchives Add files to extract
-                Dim m4 As Match = Regex.Match(e.Data, "\s+(Missing|Broken|Misnamed|Complete|Damaged)\s+[:]\s+", RegexOptions.IgnoreCase)
-                ' Found, Good and Useless lines are not listed for extraction. m4.Value keeps its
+                Dim statusMatch As Match = Regex.Match(e.Data, "\s+(Missing|Broken|Misnamed|Complete|Damaged)\s+[:]\s+", RegexOptions.IgnoreCase)
+                ' Found, Good and Useless lines are not listed for extraction. statusMatch.Value keeps its
                 ' surrounding spaces and colon, so entries look like " Missing : - name".
-                If m4.Success AndAlso Not eDataFinal.ToLower.EndsWith(".par2") Then
+                If statusMatch.Success AndAlso Not eDataFinal.ToLower.EndsWith(".par2") Then
                     ListBoxArchives.Items.Add(eDataFinal)
-                    ListBoxArchivesSmartExtractions.Items.Add(m4.Value & " - " & eDataFinal)
+                    ListBoxArchivesSmartExtractions.Items.Add(statusMatch.Value & " - " & eDataFinal)
                 End If
 
                 eDataSliceProgress = Regex.Replace(eData.Replace("""", ""),
