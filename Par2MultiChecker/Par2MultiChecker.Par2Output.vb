@@ -81,7 +81,6 @@ Partial Public Class Par2MultiChecker
                 If SliceOf.Success Then
                     eDataSlicePar2 = Regex.Replace(SliceOf.Value, _
                         "\s+\d+\s+\d+\s+[^\d+]\s+", "", RegexOptions.IgnoreCase)
-                    eDataSlicePar2 = eDataSlicePar2
                 End If
 
                 eDataSlice = Regex.Replace(eData.Replace("""", ""), _
