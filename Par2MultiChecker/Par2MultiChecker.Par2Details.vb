@@ -165,9 +165,9 @@ Partial Public Class Par2MultiChecker
             ' The piece is nested under the last top-level node. When that node is a Missing
             ' entry, the file name before " - Missing -" becomes the split name. Otherwise
             ' SplitedName keeps its value from an earlier line.
-            Dim lastnode As Match = Regex.Match(Par2TreeView.Nodes(Par2ItemsNumber).Nodes(Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Count - 1).Text, "^.+ - Missing -", RegexOptions.IgnoreCase)
-            If lastnode.Success Then
-                SplitedName = lastnode.Value.Replace(" - Missing -", "")
+            Dim missingEntry As Match = Regex.Match(Par2TreeView.Nodes(Par2ItemsNumber).Nodes(Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Count - 1).Text, "^.+ - Missing -", RegexOptions.IgnoreCase)
+            If missingEntry.Success Then
+                SplitedName = missingEntry.Value.Replace(" - Missing -", "")
             End If
             IsThereIsSplittedFiles = True
             ListBoxSplitted.Items.Add(eDataFinal)
@@ -457,10 +457,10 @@ Partial Public Class Par2MultiChecker
 
         ' The closing separator is always added, but it is scrolled into view only when
         ' MainExpandScrollDetails is set.
-        Dim EndEndNode As TreeNode = Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("------------------------------------------------------------------------------------------------------------------------------------------------------")
-        EndEndNode.ImageIndex = 8
+        Dim closingSeparator As TreeNode = Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("------------------------------------------------------------------------------------------------------------------------------------------------------")
+        closingSeparator.ImageIndex = 8
         If MainExpandScrollDetails Then
-            EndEndNode.EnsureVisible()
+            closingSeparator.EnsureVisible()
         End If
     End Sub
 
