@@ -26,7 +26,7 @@ Partial Public Class Par2MultiChecker
             If AdditionalMatch.Success Then
                 ' For '  3   12 : "a.rar"' the name becomes a.rar, with quotes removed, and
                 ' FileBlocks becomes 12, the number just before the colon.
-                Dim AdditionalFileName As String = Regex.Match(eData, "(?<=\s+\d+\s+\d+\s+[:]\s+).+(?=$)").Value.Replace(Chr(34), "")
+                Dim AdditionalFileName As String = Regex.Match(eData, "(?<=\s+\d+\s+\d+\s+[:]\s+).+(?=$)").Value.Replace(ControlChars.Quote, "")
                 Dim FileBlocks As Integer = CInt(Regex.Match(eData, "\d+\s+[:]\s+").Value.Replace(":", "").Replace(" ", ""))
 
                 AdditionalFilesCount += 1
@@ -107,37 +107,37 @@ Partial Public Class Par2MultiChecker
         '############################################################################################################
         ' Parsing blocks statues details - parser by code
         '############################################################################################################
-        If Regex.IsMatch(eData.Replace(Chr(34), ""), "(Complete)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.ToLower.EndsWith(".par2" & Chr(34)) = False Then
+        If Regex.IsMatch(eData.Replace(ControlChars.Quote, ""), "(Complete)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.ToLower.EndsWith(".par2" & ControlChars.Quote) = False Then
             ' A line ending in .par2 followed by a quote is a recovery file. The first branches
             ' list data files directly under the set node. The later ones list recovery files
             ' under Nodes(0), the recovery group.
             Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add(eDataFinal & " - Complete" & " - ( " & eDataSlice.Replace(" of ", " / ") & " ) Blocks.").ImageIndex = 4
-        ElseIf Regex.IsMatch(eData.Replace(Chr(34), ""), "(Broken)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.ToLower.EndsWith(".par2" & Chr(34)) = False Then
+        ElseIf Regex.IsMatch(eData.Replace(ControlChars.Quote, ""), "(Broken)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.ToLower.EndsWith(".par2" & ControlChars.Quote) = False Then
             Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add(eDataFinal & " - Incomplete" & " - ( " & eDataSlice.Replace(" of ", " / ") & " ) Blocks available.").ImageIndex = 5
-        ElseIf Regex.IsMatch(eData.Replace(Chr(34), ""), "(Damaged)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.ToLower.EndsWith(".par2" & Chr(34)) = False Then
+        ElseIf Regex.IsMatch(eData.Replace(ControlChars.Quote, ""), "(Damaged)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.ToLower.EndsWith(".par2" & ControlChars.Quote) = False Then
             Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add(eDataFinal & " - Incomplete" & " - ( " & eDataSlice.Replace(" of ", " / ") & " ) Blocks available.").ImageIndex = 5
-        ElseIf Regex.IsMatch(eData.Replace(Chr(34), ""), "(Misnamed)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.ToLower.EndsWith(".par2" & Chr(34)) = False Then
+        ElseIf Regex.IsMatch(eData.Replace(ControlChars.Quote, ""), "(Misnamed)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.ToLower.EndsWith(".par2" & ControlChars.Quote) = False Then
             ' A misnamed entry is nested under the last top-level node, the entry added just
             ' before it, instead of becoming a node of its own.
             Par2TreeView.Nodes(Par2ItemsNumber).Nodes(Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Count - 1).Nodes.Add(eDataFinal & " - Misnamed" & " - ( " & eDataSlice.Replace(" of ", " / ") & " ) Blocks.").ImageIndex = 5
-        ElseIf Regex.IsMatch(eData.Replace(Chr(34), ""), "(Missing)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.ToLower.EndsWith(".par2" & Chr(34)) = False Then
+        ElseIf Regex.IsMatch(eData.Replace(ControlChars.Quote, ""), "(Missing)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.ToLower.EndsWith(".par2" & ControlChars.Quote) = False Then
             Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add(eDataFinal & " - Missing" & " - ( " & eDataSlice.Replace(" of ", " / ") & " ) Blocks.").ImageIndex = 6
-        ElseIf Regex.IsMatch(eData.Replace(Chr(34), ""), "(Good)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.ToLower.EndsWith(".par2" & Chr(34)) = False Then
+        ElseIf Regex.IsMatch(eData.Replace(ControlChars.Quote, ""), "(Good)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.ToLower.EndsWith(".par2" & ControlChars.Quote) = False Then
             Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add(eDataFinal & " - Good.").ImageIndex = 1
-        ElseIf Regex.IsMatch(eData.Replace(Chr(34), ""), "(Good)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.ToLower.EndsWith(".par2" & Chr(34)) Then
+        ElseIf Regex.IsMatch(eData.Replace(ControlChars.Quote, ""), "(Good)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.ToLower.EndsWith(".par2" & ControlChars.Quote) Then
             PAR2RecoveryFilesCount += 1
             Par2TreeView.Nodes(Par2ItemsNumber).Nodes(0).Nodes.Add(eDataFinal & " - Good" & " - Contains " & eDataSlicePar2 & " recovery data blocks.").ImageIndex = 1
-        ElseIf Regex.IsMatch(eData.Replace(Chr(34), ""), "(Useless)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.ToLower.EndsWith(".par2" & Chr(34)) Then
+        ElseIf Regex.IsMatch(eData.Replace(ControlChars.Quote, ""), "(Useless)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.ToLower.EndsWith(".par2" & ControlChars.Quote) Then
             PAR2RecoveryFilesCount += 1
             Par2TreeView.Nodes(Par2ItemsNumber).Nodes(0).Nodes.Add(eDataFinal & " - Useless" & " - Contains " & eDataSlicePar2 & " recovery data blocks.").ImageIndex = 1
-        ElseIf Regex.IsMatch(eData.Replace(Chr(34), ""), "(Broken)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.ToLower.EndsWith(".par2" & Chr(34)) Then
+        ElseIf Regex.IsMatch(eData.Replace(ControlChars.Quote, ""), "(Broken)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.ToLower.EndsWith(".par2" & ControlChars.Quote) Then
             ' With ExceedPars set, broken or damaged recovery files are neither counted nor
             ' listed.
             If ExceedPars = False Then
                 PAR2RecoveryFilesCount += 1
                 Par2TreeView.Nodes(Par2ItemsNumber).Nodes(0).Nodes.Add(eDataFinal & " - Broken" & " - Contains " & eDataSlicePar2 & " recovery data blocks.").ImageIndex = 2
             End If
-        ElseIf Regex.IsMatch(eData.Replace(Chr(34), ""), "(Damaged)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.ToLower.EndsWith(".par2" & Chr(34)) Then
+        ElseIf Regex.IsMatch(eData.Replace(ControlChars.Quote, ""), "(Damaged)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.ToLower.EndsWith(".par2" & ControlChars.Quote) Then
             If ExceedPars = False Then
                 PAR2RecoveryFilesCount += 1
                 Par2TreeView.Nodes(Par2ItemsNumber).Nodes(0).Nodes.Add(eDataFinal & " - Damaged" & " - Contains " & eDataSlicePar2 & " recovery data blocks.").ImageIndex = 2
@@ -155,7 +155,7 @@ Partial Public Class Par2MultiChecker
         Dim InputFileSlice As Match = Regex.Match(eData, "\bInput File Slice found\b\s+[:]\s+|\bInput File Slice found\b[:]\s+", RegexOptions.IgnoreCase)
         ' Lines with "Found :" are pieces of a split file. The match ignores case, so the "Input
         ' File Slice found" summary line would also match and has to be excluded by both checks.
-        If Regex.IsMatch(eData.Replace(Chr(34), ""), "(Found)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.Contains("Input File Slice found :") = False AndAlso InputFileSlice.Success = False Then
+        If Regex.IsMatch(eData.Replace(ControlChars.Quote, ""), "(Found)\s+[:]\s+", RegexOptions.IgnoreCase) AndAlso eData.Contains("Input File Slice found :") = False AndAlso InputFileSlice.Success = False Then
             ' eDataSlice must read "x of y". For "5 of 20", FullSlice becomes 20 and SplitedBlocks
             ' grows by 5. Without "of" the Split has no second element and indexing it throws. Val
             ' turns a non-numeric part into 0.
@@ -186,19 +186,19 @@ Partial Public Class Par2MultiChecker
 
         ' A .par2 line containing "/  " reports a PAR2 file as if it were a data file. Setting
         ' eDataInvalidPar2 makes the end summary add the note that PAR2 data needs repair.
-        If eData.Contains("Complete") AndAlso eData.Contains("/  ") AndAlso eData.ToLower.EndsWith(".par2" & Chr(34)) Then
+        If eData.Contains("Complete") AndAlso eData.Contains("/  ") AndAlso eData.ToLower.EndsWith(".par2" & ControlChars.Quote) Then
             Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add(eDataFinal & " - Complete" & " - ( " & eDataSlice.Replace(" of ", " / ") & " ) Blocks.").ImageIndex = 19
             eDataInvalidPar2 = True
-        ElseIf eData.Contains("Broken") AndAlso eData.Contains("/  ") AndAlso eData.ToLower.EndsWith(".par2" & Chr(34)) Then
+        ElseIf eData.Contains("Broken") AndAlso eData.Contains("/  ") AndAlso eData.ToLower.EndsWith(".par2" & ControlChars.Quote) Then
             Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add(eDataFinal & " - Damaged" & " - ( " & eDataSlice.Replace(" of ", " / ") & " ) Blocks.").ImageIndex = 20
             eDataInvalidPar2 = True
-        ElseIf eData.Contains("Damaged") AndAlso eData.Contains("/  ") AndAlso eData.ToLower.EndsWith(".par2" & Chr(34)) Then
+        ElseIf eData.Contains("Damaged") AndAlso eData.Contains("/  ") AndAlso eData.ToLower.EndsWith(".par2" & ControlChars.Quote) Then
             Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add(eDataFinal & " - Damaged" & " - ( " & eDataSlice.Replace(" of ", " / ") & " ) Blocks.").ImageIndex = 20
             eDataInvalidPar2 = True
-        ElseIf eData.Contains("Missing") AndAlso eData.Contains("/  ") AndAlso eData.ToLower.EndsWith(".par2" & Chr(34)) Then
+        ElseIf eData.Contains("Missing") AndAlso eData.Contains("/  ") AndAlso eData.ToLower.EndsWith(".par2" & ControlChars.Quote) Then
             Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add(eDataFinal & " - Missing" & " - ( " & eDataSlice.Replace(" of ", " / ") & " ) Blocks.").ImageIndex = 21
             eDataInvalidPar2 = True
-        ElseIf eData.Contains("Misnamed") AndAlso eData.Contains("/  ") AndAlso eData.ToLower.EndsWith(".par2" & Chr(34)) Then
+        ElseIf eData.Contains("Misnamed") AndAlso eData.Contains("/  ") AndAlso eData.ToLower.EndsWith(".par2" & ControlChars.Quote) Then
             Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add(eDataFinal & " - Misnamed" & " - ( " & eDataSlice.Replace(" of ", " / ") & " ) Blocks.").ImageIndex = 20
             eDataInvalidPar2 = True
         End If
@@ -257,21 +257,21 @@ Partial Public Class Par2MultiChecker
             ' Repair results are parsed only when Use2Process is False. Repaired or restored
             ' recovery files get image 19 and data files get image 4. Both count as repaired and
             ' as completed.
-            If eData.Contains("Repaired : ") AndAlso eData.ToLower.EndsWith(".par2" & Chr(34)) = False Then
+            If eData.Contains("Repaired : ") AndAlso eData.ToLower.EndsWith(".par2" & ControlChars.Quote) = False Then
                 Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add(eDataFinal.Replace("Repaired : ", "") & " - Repaired.").ImageIndex = 4
                 eDataTotalRepaired += 1
                 eDataTotalCompletedFiles += 1
-            ElseIf eData.Contains("Repaired : ") AndAlso eData.ToLower.EndsWith(".par2" & Chr(34)) Then
+            ElseIf eData.Contains("Repaired : ") AndAlso eData.ToLower.EndsWith(".par2" & ControlChars.Quote) Then
                 Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add(eDataFinal.Replace("Repaired : ", "") & " - Repaired.").ImageIndex = 19
                 eDataTotalRepaired += 1
                 eDataTotalCompletedFiles += 1
             End If
 
-            If eData.Contains("Restored : ") AndAlso eData.ToLower.EndsWith(".par2" & Chr(34)) = False Then
+            If eData.Contains("Restored : ") AndAlso eData.ToLower.EndsWith(".par2" & ControlChars.Quote) = False Then
                 Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add(eDataFinal.Replace("Restored : ", "") & " - Restored.").ImageIndex = 4
                 eDataTotalRepaired += 1
                 eDataTotalCompletedFiles += 1
-            ElseIf eData.Contains("Restored : ") AndAlso eData.ToLower.EndsWith(".par2" & Chr(34)) Then
+            ElseIf eData.Contains("Restored : ") AndAlso eData.ToLower.EndsWith(".par2" & ControlChars.Quote) Then
                 Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add(eDataFinal.Replace("Restored : ", "") & " - Restored.").ImageIndex = 19
                 eDataTotalRepaired += 1
                 eDataTotalCompletedFiles += 1
