@@ -1,18 +1,10 @@
-Imports Par2MultiChecker.BackgroundWorkerFunctions
-Imports Par2MultiChecker.BackgroundWorkerProcessInfo
-Imports Par2MultiChecker.Classes.Json
-Imports Par2MultiChecker.Classes.DiskSpace
 Imports Par2MultiChecker.VistaThemes
-Imports Par2MultiChecker.Classes.Par2MultiCheckerFunctions
-Imports Par2MultiChecker.Classes.Par2MultiCheckerVariables
 Imports System.ComponentModel
 Imports System.IO
 Imports System.Media
 Imports System.Threading
-Imports Par2MultiChecker.Classes
 Imports Par2MultiChecker.WinTaskbar
 Imports Par2MultiChecker.WinTaskbar.Controls
-Imports Par2MultiChecker.Classes.Settings
 
 Partial Public Class Par2MultiChecker
     Inherits Form
@@ -86,7 +78,6 @@ Partial Public Class Par2MultiChecker
         If Par2TreeView.Nodes.Count = 0 Then
             Try
                 Dim intSelectedItemIndex As Integer
-                Dim intFocusedItemIndex As Integer
                 Dim lstSelectedItems As New List(Of Integer)
                 Dim lviSelectedItem As ListViewItem
                 Dim lviItem As ListViewItem
