@@ -77,7 +77,7 @@ Partial Public Class Par2MultiChecker
         ' with the wrong details.
         If Par2TreeView.Nodes.Count = 0 Then
             Try
-                Dim intSelectedItemIndex As Integer
+                Dim intBoundaryIndex As Integer
                 Dim lstSelectedItems As New List(Of Integer)
                 Dim lviSelectedItem As ListViewItem
                 Dim lviItem As ListViewItem
@@ -86,19 +86,19 @@ Partial Public Class Par2MultiChecker
                 ' Boundary index for the move direction: the last item when moving down, 0 when
                 ' moving up. If any selected item already sits on that boundary, nothing moves at
                 ' all, so the selected block keeps its spacing.
-                intSelectedItemIndex = lvwListView.Items.Count - 1
+                intBoundaryIndex = lvwListView.Items.Count - 1
 
-                'If blnMoveUp is set to True then set intSelectedItemIndex to 0 as we are moving the selected items UP.
+                'If blnMoveUp is set to True then set intBoundaryIndex to 0 as we are moving the selected items UP.
                 If blnMoveUp = True Then
-                    intSelectedItemIndex = 0
+                    intBoundaryIndex = 0
                 End If
 
                 For Each lviSelectedItem In lvwListView.SelectedItems
                     'Add each selected item's index to the collection. 
                     lstSelectedItems.Add(lviSelectedItem.Index)
 
-                    'If the intSelectedItemIndex is equal to the index of one of the selected items then there is no point in moving any further.
-                    If lviSelectedItem.Index = intSelectedItemIndex Then
+                    'If the intBoundaryIndex is equal to the index of one of the selected items then there is no point in moving any further.
+                    If lviSelectedItem.Index = intBoundaryIndex Then
                         Exit Sub
                     End If
                 Next
@@ -353,7 +353,7 @@ Partial Public Class Par2MultiChecker
     Private Sub ToolButton_Cancel_Click(sender As Object, e As EventArgs) Handles ToolButton_Cancel.Click
         On Error Resume Next
         ' The current item index is captured once and used for the colour change below.
-        Dim par2Count = Par2ItemsNumber
+        Dim currentItemIndex = Par2ItemsNumber
         ' The abort flag is set first, so the completion handler sees it and marks the remaining
         ' items as cancelled.
         eDataIsAborted = True
@@ -380,10 +380,10 @@ Partial Public Class Par2MultiChecker
         ErrorProvider1.Clear()
         ' An item cancelled while its status says extracting is shown green; any other cancelled
         ' item is shown red.
-        If Par2ListView.Items(par2Count).SubItems(1).Text.ToLower.Contains("extracting") Then
-            Par2ListView.Items(par2Count).ForeColor = Color.Green
+        If Par2ListView.Items(currentItemIndex).SubItems(1).Text.ToLower.Contains("extracting") Then
+            Par2ListView.Items(currentItemIndex).ForeColor = Color.Green
         Else
-            Par2ListView.Items(par2Count).ForeColor = Color.Red
+            Par2ListView.Items(currentItemIndex).ForeColor = Color.Red
         End If
         Label_Percent.Text = "100%"
         ProgressBar_Progress.Value = ProgressBar_Progress.Maximum
@@ -565,11 +565,11 @@ Partial Public Class Par2MultiChecker
     ''' </summary>
     Private Sub DeleteAdditionalFiles()
         Dim CurrentDriveInfo As DriveInfo
-        Dim FullFilePath As String
+        Dim ParentFolderPath As String
         Dim FullFileDirectory As String
         Try
-            FullFilePath = My.Computer.FileSystem.GetParentPath(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text)
-            CurrentDriveInfo = My.Computer.FileSystem.GetDriveInfo(FullFilePath)
+            ParentFolderPath = My.Computer.FileSystem.GetParentPath(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text)
+            CurrentDriveInfo = My.Computer.FileSystem.GetDriveInfo(ParentFolderPath)
             If CurrentDriveInfo.DriveType = DriveType.CDRom Then
                 Exit Sub
             End If
@@ -587,18 +587,18 @@ Partial Public Class Par2MultiChecker
                 If DeletePermanently = False Then
                     ' Entries are file names relative to the item's folder; empty entries are
                     ' skipped.
-                    For Each RarFile As String In AdditionalFilesList
-                        If RarFile <> "" Then
-                            My.Computer.FileSystem.DeleteFile(FullFileDirectory & "\" & RarFile, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
+                    For Each AdditionalFile As String In AdditionalFilesList
+                        If AdditionalFile <> "" Then
+                            My.Computer.FileSystem.DeleteFile(FullFileDirectory & "\" & AdditionalFile, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
                             DeletingFilesCount += 1
                         End If
                     Next
                 Else
-                    For Each RarFile As String In AdditionalFilesList
-                        If RarFile <> "" Then
+                    For Each AdditionalFile As String In AdditionalFilesList
+                        If AdditionalFile <> "" Then
                             ' File.Delete does not throw for a missing file, so in this branch the
                             ' count can include names that were not present.
-                            File.Delete(FullFileDirectory & "\" & RarFile)
+                            File.Delete(FullFileDirectory & "\" & AdditionalFile)
                             DeletingFilesCount += 1
                         End If
                     Next
