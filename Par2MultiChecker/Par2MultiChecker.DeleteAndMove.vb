@@ -411,9 +411,7 @@ Partial Public Class Par2MultiChecker
         End If
 
         Dim FilePath As String = Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text
-        Dim FileName As String = Path.GetFileName(FilePath)
         Dim DirInfo As String = Path.GetDirectoryName(FilePath)
-        Dim DirFolderName As String = New IO.DirectoryInfo(DirInfo).Name
 
         ' Unlike the other delete steps, this one searches subfolders too. It always deletes
         ' permanently, whatever DeletePermanently is set to.
