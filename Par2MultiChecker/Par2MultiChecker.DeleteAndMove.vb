@@ -411,11 +411,11 @@ Partial Public Class Par2MultiChecker
         End If
 
         Dim FilePath As String = Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text
-        Dim DirInfo As String = Path.GetDirectoryName(FilePath)
+        Dim FolderPath As String = Path.GetDirectoryName(FilePath)
 
         ' Unlike the other delete steps, this one searches subfolders too. It always deletes
         ' permanently, whatever DeletePermanently is set to.
-        For Each foundFile As String In My.Computer.FileSystem.GetFiles(DirInfo, FileIO.SearchOption.SearchAllSubDirectories, "*.tmp")
+        For Each foundFile As String In My.Computer.FileSystem.GetFiles(FolderPath, FileIO.SearchOption.SearchAllSubDirectories, "*.tmp")
 
             ' Only temporary files ending in "_par.tmp" are removed. Other .tmp files are left
             ' alone.
@@ -467,8 +467,8 @@ Partial Public Class Par2MultiChecker
                             Try
                                 Dim FilePath As String = Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text
                                 Dim FileName As String = Path.GetFileName(FilePath)
-                                Dim DirInfo As String = Path.GetDirectoryName(FilePath)
-                                Dim DirFolderName As String = New IO.DirectoryInfo(DirInfo).Name
+                                Dim FolderPath As String = Path.GetDirectoryName(FilePath)
+                                Dim DirFolderName As String = New IO.DirectoryInfo(FolderPath).Name
 
                                 Par2ListView.Items(Par2ItemsNumber).SubItems(1).Text = "Moving Folder..."
                                 Label_Status.Text = "Moving Folder Is In Progress..."
@@ -510,11 +510,11 @@ Partial Public Class Par2MultiChecker
 
         Done_FolderMoved = Done_FolderMoved + 1
         Par2ListView.Items(Par2ItemsNumber).SubItems(1).Text = "Folder Moved."
-        Dim Child_tmp As TreeNode = Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("Folder Moved.")
-        Child_tmp.ImageIndex = 10
+        Dim StatusNode As TreeNode = Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("Folder Moved.")
+        StatusNode.ImageIndex = 10
         ' The new node is scrolled into view only when detail auto-scrolling is on.
         If MainExpandScrollDetails = True Then
-            Child_tmp.EnsureVisible()
+            StatusNode.EnsureVisible()
         End If
         Dim Child_Line As TreeNode = Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("------------------------------------------------------------------------------------------------------------------------------------------------------")
         Child_Line.ImageIndex = 8
@@ -532,10 +532,10 @@ Partial Public Class Par2MultiChecker
 
         Done_FolderMoveError = Done_FolderMoveError + 1
         Par2ListView.Items(Par2ItemsNumber).SubItems(1).Text = "Error while moving folder!"
-        Dim Child_tmp As TreeNode = Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("Error while moving folder: " & FolderErrorDescription)
-        Child_tmp.ImageIndex = 16
+        Dim StatusNode As TreeNode = Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("Error while moving folder: " & FolderErrorDescription)
+        StatusNode.ImageIndex = 16
         If MainExpandScrollDetails = True Then
-            Child_tmp.EnsureVisible()
+            StatusNode.EnsureVisible()
         End If
         Dim Child_Line As TreeNode = Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("------------------------------------------------------------------------------------------------------------------------------------------------------")
         Child_Line.ImageIndex = 8
