@@ -33,9 +33,7 @@ Partial Public Class Par2MultiChecker
     End Function
 
     Public Function GetFileSize(ByVal FilePath As String) As Long
-        Dim s As New IO.FileInfo(FilePath)
-        Dim i As Long = s.Length
-        Return i
+        Return New IO.FileInfo(FilePath).Length
     End Function
 
     ''' <summary>
@@ -115,11 +113,9 @@ Partial Public Class Par2MultiChecker
                 If Me.FolderRenameRemoveUnwantedCharacters Then
 
                     ' Replacing selected letters with " ".
-                    Dim UnwantedChar As String = Me.FolderRenameRemoveUnwantedCharactersList
                     ' Entries are separated by "|". An empty entry, as from a trailing "|", makes
                     ' String.Replace throw, which ends up as a rename error in the catch below.
-                    Dim CharArray As String() = UnwantedChar.Split("|"c)
-                    For Each Chars As String In CharArray
+                    For Each Chars As String In Me.FolderRenameRemoveUnwantedCharactersList.Split("|"c)
                         FolderRenamed = FolderRenamed.Replace(Chars, " ")
                     Next
 
