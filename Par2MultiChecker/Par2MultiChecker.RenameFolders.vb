@@ -78,8 +78,8 @@ Partial Public Class Par2MultiChecker
         Try
 
             Dim ParentPath As String = My.Computer.FileSystem.GetParentPath(Me.Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text)
-            Dim ParentPathInfo = My.Computer.FileSystem.GetDriveInfo(ParentPath)
-            If ParentPathInfo.DriveType = DriveType.CDRom Then
+            Dim ParentDriveInfo = My.Computer.FileSystem.GetDriveInfo(ParentPath)
+            If ParentDriveInfo.DriveType = DriveType.CDRom Then
                 Exit Sub
             End If
 
@@ -318,10 +318,10 @@ Partial Public Class Par2MultiChecker
             FolderNodeRename.EnsureVisible()
         End If
 
-        Dim BlankLineNode As TreeNode = Me.Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("------------------------------------------------------------------------------------------------------------------------------------------------------")
-        BlankLineNode.ImageIndex = 8
+        Dim SeparatorNode As TreeNode = Me.Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("------------------------------------------------------------------------------------------------------------------------------------------------------")
+        SeparatorNode.ImageIndex = 8
         If Me.MainExpandScrollDetails Then
-            BlankLineNode.EnsureVisible()
+            SeparatorNode.EnsureVisible()
         End If
     End Sub
 
@@ -339,10 +339,10 @@ Partial Public Class Par2MultiChecker
             FolderNodeRename.EnsureVisible()
         End If
 
-        Dim BlankLineNode As TreeNode = Me.Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("------------------------------------------------------------------------------------------------------------------------------------------------------")
-        BlankLineNode.ImageIndex = 8
+        Dim SeparatorNode As TreeNode = Me.Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("------------------------------------------------------------------------------------------------------------------------------------------------------")
+        SeparatorNode.ImageIndex = 8
         If Me.MainExpandScrollDetails Then
-            BlankLineNode.EnsureVisible()
+            SeparatorNode.EnsureVisible()
         End If
     End Sub
 
