@@ -483,8 +483,7 @@ Partial Public Class Par2MultiChecker
                     Dim Filenamepath As String = IO.Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text.Replace("""", ""))
                     d.UnPackAll(ExtractPath & "\" & Path.GetFileName(Filenamepath))
                 ElseIf (RARAppendArchiveName) Then
-                    Dim ArchiveName As String = d.RARHeader.ArcName
-                    d.UnPackAll(ExtractPath & "\" & Path.GetFileNameWithoutExtension(ArchiveName))
+                    d.UnPackAll(ExtractPath & "\" & Path.GetFileNameWithoutExtension(d.RARHeader.ArcName))
                 ElseIf (RARJustAsIs) Then
                     d.UnPackAll(ExtractPath)
                 End If
@@ -533,8 +532,7 @@ Partial Public Class Par2MultiChecker
             If Not (Par2BackgroundWorker.CancellationPending) Then
                 If ErrorsNum <= 0 Then
                     If DeleteRar = True Then
-                        Dim VariableWorker As New MethodInvoker(AddressOf DeleteRARFiles)
-                        Me.Invoke(VariableWorker)
+                        Me.Invoke(New MethodInvoker(AddressOf DeleteRARFiles))
                     End If
                 End If
             End If
@@ -569,8 +567,7 @@ Partial Public Class Par2MultiChecker
                     Dim Filenamepath As String = IO.Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text.Replace("""", ""))
                     d.UnPackAll(ExtractPath & "\" & Path.GetFileName(Filenamepath))
                 ElseIf (RARAppendArchiveName) Then
-                    Dim ArchiveName As String = d.RARHeader.ArcName
-                    d.UnPackAll(ExtractPath & "\" & Path.GetFileNameWithoutExtension(ArchiveName))
+                    d.UnPackAll(ExtractPath & "\" & Path.GetFileNameWithoutExtension(d.RARHeader.ArcName))
                 ElseIf (RARJustAsIs) Then
                     d.UnPackAll(ExtractPath)
                 End If
