@@ -20,8 +20,8 @@ Partial Public Class Par2MultiChecker
 
     Private Sub ContextMenuItem_NZBClub_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ContextMenuItem_NZBClub.Click
         Try
-            For Item2 As Integer = 0 To Par2ListView.SelectedItems.Count - 1
-                GetPar2FileName = Path.GetFileName(Par2ListView.SelectedItems(Item2).SubItems(2).Text)
+            For Par2Index As Integer = 0 To Par2ListView.SelectedItems.Count - 1
+                GetPar2FileName = Path.GetFileName(Par2ListView.SelectedItems(Par2Index).SubItems(2).Text)
                 ' Strips a PAR2 volume suffix so the search uses the set's base name, e.g.
                 ' "Show.S01.vol03+04.par2" becomes "Show.S01".
                 GetPar2FileName = Regex.Replace(GetPar2FileName, ".[v]ol\d+(\+)\d+(\.par2)$|_[v]ol\d+(\+)\d+(\.par2)$|-[v]ol\d+(\+)\d+(\.par2)$|\s+[v]ol\d+(\+)\d+(\.par2)$", "", RegexOptions.IgnoreCase)
@@ -38,8 +38,8 @@ Partial Public Class Par2MultiChecker
 
     Private Sub ContextMenuItem_NZBSearch_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ContextMenuItem_NZBSearch.Click
         Try
-            For Item2 As Integer = 0 To Par2ListView.SelectedItems.Count - 1
-                GetPar2FileName = Path.GetFileName(Par2ListView.SelectedItems(Item2).SubItems(2).Text)
+            For Par2Index As Integer = 0 To Par2ListView.SelectedItems.Count - 1
+                GetPar2FileName = Path.GetFileName(Par2ListView.SelectedItems(Par2Index).SubItems(2).Text)
                 GetPar2FileName = Regex.Replace(GetPar2FileName, ".[v]ol\d+(\+)\d+(\.par2)$|_[v]ol\d+(\+)\d+(\.par2)$|-[v]ol\d+(\+)\d+(\.par2)$|\s+[v]ol\d+(\+)\d+(\.par2)$", "", RegexOptions.IgnoreCase)
                 GetPar2FileName = Regex.Replace(GetPar2FileName, "\.(par2|sfv|md5)$", "", RegexOptions.IgnoreCase)
                 SearchURL = ("http://www.nzbsearch.net/search.aspx?q=" & GetPar2FileName & "&st=5")
@@ -52,8 +52,8 @@ Partial Public Class Par2MultiChecker
 
     Private Sub ContextMenuItem_MysterBin_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ContextMenuItem_MysterBin.Click
         Try
-            For Item2 As Integer = 0 To Par2ListView.SelectedItems.Count - 1
-                GetPar2FileName = Path.GetFileName(Par2ListView.SelectedItems(Item2).SubItems(2).Text)
+            For Par2Index As Integer = 0 To Par2ListView.SelectedItems.Count - 1
+                GetPar2FileName = Path.GetFileName(Par2ListView.SelectedItems(Par2Index).SubItems(2).Text)
                 GetPar2FileName = Regex.Replace(GetPar2FileName, ".[v]ol\d+(\+)\d+(\.par2)$|_[v]ol\d+(\+)\d+(\.par2)$|-[v]ol\d+(\+)\d+(\.par2)$|\s+[v]ol\d+(\+)\d+(\.par2)$", "", RegexOptions.IgnoreCase)
                 GetPar2FileName = Regex.Replace(GetPar2FileName, "\.(par2|sfv|md5)$", "", RegexOptions.IgnoreCase)
                 SearchURL = (" http://www.mysterbin.com/search?q=" & GetPar2FileName & "&start=0&nresults=100")
@@ -71,14 +71,14 @@ Partial Public Class Par2MultiChecker
 
         ' Any row that fails is skipped silently, and the loop goes on.
         On Error Resume Next
-        For Item2 As Integer = 0 To Par2ListView.SelectedItems.Count - 1
+        For Par2Index As Integer = 0 To Par2ListView.SelectedItems.Count - 1
 
             ' An existing file is selected in Explorer. If the file is gone but its folder
             ' remains, the folder is selected in its parent instead.
-            If My.Computer.FileSystem.FileExists(Par2ListView.SelectedItems(Item2).SubItems(2).Text) Then
-                Shell(("explorer /select,""" & Par2ListView.SelectedItems(Item2).SubItems(2).Text & """"), AppWinStyle.MaximizedFocus)
-            ElseIf My.Computer.FileSystem.DirectoryExists(Path.GetDirectoryName(Par2ListView.SelectedItems(Item2).SubItems(2).Text)) Then
-                Shell(("explorer /select,""" & Path.GetDirectoryName(Par2ListView.SelectedItems(Item2).SubItems(2).Text) & """"), AppWinStyle.MaximizedFocus)
+            If My.Computer.FileSystem.FileExists(Par2ListView.SelectedItems(Par2Index).SubItems(2).Text) Then
+                Shell(("explorer /select,""" & Par2ListView.SelectedItems(Par2Index).SubItems(2).Text & """"), AppWinStyle.MaximizedFocus)
+            ElseIf My.Computer.FileSystem.DirectoryExists(Path.GetDirectoryName(Par2ListView.SelectedItems(Par2Index).SubItems(2).Text)) Then
+                Shell(("explorer /select,""" & Path.GetDirectoryName(Par2ListView.SelectedItems(Par2Index).SubItems(2).Text) & """"), AppWinStyle.MaximizedFocus)
             End If
 
         Next
@@ -90,16 +90,16 @@ Partial Public Class Par2MultiChecker
     Private Sub ContextMenuItem_SkipCurrentFile_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ContextMenuItem_SkipCurrentFile.Click
 
         On Error Resume Next
-        Dim KillProcess As Boolean = False
+        Dim ProcessKilled As Boolean = False
         ' The process is killed and counted as cancelled only if it is still running, so a
         ' finished check is never counted twice.
         If Not (Par2ProcessInfo.HasExited()) Then
-            KillProcess = True
+            ProcessKilled = True
             Par2ProcessInfo.Kill()
             Me.Done_Cancelled += 1
         End If
         Par2ListView.Items(Par2ItemsNumber).SubItems(1).Text = ("Skipped by User!")
-        If KillProcess Then
+        If ProcessKilled Then
             Par2ListView.Items(Par2ItemsNumber).ForeColor = Color.Red
             Par2ListView.Items(Par2ItemsNumber).ImageIndex = 13
             ' Tree nodes parallel the list rows by index, so Par2ItemsNumber addresses the same
@@ -124,7 +124,7 @@ Partial Public Class Par2MultiChecker
     Private Sub ContextMenuItem_RemoveFromList_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ContextMenuItem_RemoveFromList.Click
 
         On Error Resume Next
-        For Item2 As Integer = 0 To Par2ListView.SelectedItems.Count - 1
+        For i As Integer = 0 To Par2ListView.SelectedItems.Count - 1
             ' Removing a row shrinks the selection, so index 0 is taken on every pass. The loop
             ' count was fixed before the first removal. The tree node is removed first, while the
             ' row's index still points to it, which keeps both collections aligned.
@@ -173,8 +173,8 @@ Partial Public Class Par2MultiChecker
         End If
 
         ' Column 4 is blanked on every row before FindDuplicatesFolders runs over what is left.
-        For Potinsl As Integer = 0 To Par2ListView.Items.Count - 1
-            Par2ListView.Items(Potinsl).SubItems(4).Text = ""
+        For ItemIndex As Integer = 0 To Par2ListView.Items.Count - 1
+            Par2ListView.Items(ItemIndex).SubItems(4).Text = ""
         Next
         Par2ListView.Invoke(New MethodInvoker(AddressOf FindDuplicatesFolders))
         Par2ListView_TotalItemCount = Par2ListView.Items.Count
@@ -187,14 +187,14 @@ Partial Public Class Par2MultiChecker
     Private Sub ContextMenuItem_DeleteHash_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ContextMenuItem_DeleteHash.Click
 
         On Error Resume Next
-        For Item2 As Integer = 0 To Par2ListView.SelectedItems.Count - 1
+        For Par2Index As Integer = 0 To Par2ListView.SelectedItems.Count - 1
 
-            Dim GetPar2FileName As String = Par2ListView.SelectedItems(Item2).SubItems(2).Text
+            Dim CheckedFilePath As String = Par2ListView.SelectedItems(Par2Index).SubItems(2).Text
             Dim currentCrc As New CRC32
             Dim Par2HashFolder As String = ""
             Dim currentCrcValue As Int32
             ' FileShare.ReadWrite lets the file be read while another process still has it open.
-            Dim fs As New System.IO.FileStream(GetPar2FileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1024)
+            Dim fs As New System.IO.FileStream(CheckedFilePath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1024)
             ' The CRC32 of the whole verification file is read as a 32-bit integer and printed as
             ' eight hex digits (255 becomes "000000FF"). That text names the file's folder under
             ' Par2HashFiles.
@@ -287,17 +287,17 @@ Partial Public Class Par2MultiChecker
         ' back to "Waiting...", and the rest are marked as not found.
         If Par2BackgroundWorker.IsBusy = False Then
             If Par2BackgroundWorkerDragDrop.IsBusy = False Then
-                For Item2 As Integer = 0 To Par2ListView.Items.Count - 1
-                    If (IO.File.Exists(Par2ListView.Items(Item2).SubItems(2).Text)) Then
-                        Par2ListView.Items(Item2).ForeColor = Color.Black
-                        Par2ListView.Items(Item2).SubItems(1).Text = "Waiting..."
-                        Par2ListView.Items(Item2).SubItems(5).Text = ""
-                        Par2ListView.Items(Item2).ImageIndex = 0
+                For ItemIndex As Integer = 0 To Par2ListView.Items.Count - 1
+                    If (IO.File.Exists(Par2ListView.Items(ItemIndex).SubItems(2).Text)) Then
+                        Par2ListView.Items(ItemIndex).ForeColor = Color.Black
+                        Par2ListView.Items(ItemIndex).SubItems(1).Text = "Waiting..."
+                        Par2ListView.Items(ItemIndex).SubItems(5).Text = ""
+                        Par2ListView.Items(ItemIndex).ImageIndex = 0
                     Else
-                        Par2ListView.Items(Item2).ForeColor = Color.Red
-                        Par2ListView.Items(Item2).SubItems(1).Text = "File not found!"
-                        Par2ListView.Items(Item2).SubItems(5).Text = ""
-                        Par2ListView.Items(Item2).ImageIndex = 13
+                        Par2ListView.Items(ItemIndex).ForeColor = Color.Red
+                        Par2ListView.Items(ItemIndex).SubItems(1).Text = "File not found!"
+                        Par2ListView.Items(ItemIndex).SubItems(5).Text = ""
+                        Par2ListView.Items(ItemIndex).ImageIndex = 13
                     End If
                 Next
 
@@ -399,36 +399,36 @@ Partial Public Class Par2MultiChecker
 
         UpdateProgress = 0
         ProgressBar_Progress.Maximum = 100
-        For Item1 As Integer = 0 To ListBoxArchives.Items.Count - 1
-            If ListBoxArchives.Items(Item1).ToString.ToLower.EndsWith(".rar") Then
+        For ArchiveIndex As Integer = 0 To ListBoxArchives.Items.Count - 1
+            If ListBoxArchives.Items(ArchiveIndex).ToString.ToLower.EndsWith(".rar") Then
                 ' Skips an archive whose name without extension is already queued, so the same set
                 ' is never extracted twice.
-                If Not FindMySpecificString_UnRARListBox(Path.GetFileNameWithoutExtension(ListBoxArchives.Items(Item1).ToString)) Then
+                If Not FindMySpecificString_UnRARListBox(Path.GetFileNameWithoutExtension(ListBoxArchives.Items(ArchiveIndex).ToString)) Then
                     ' Keeps only first volumes, matching case-insensitively. "a.rar",
                     ' "a.part1.rar" and "a.part001.rar" pass, while "a.part2.rar" and
                     ' "a.part10.rar" are dropped, so each multi-volume set is opened once from its
                     ' first part.
-                    If Regex.IsMatch(ListBoxArchives.Items(Item1).ToString, "^((?!part(?!0*1\.rar$)\d+\.rar$).)*\.(?:rar)$", RegexOptions.IgnoreCase) Then
-                        UnRARListBox.Items.Add(ListBoxArchives.Items(Item1).ToString)
+                    If Regex.IsMatch(ListBoxArchives.Items(ArchiveIndex).ToString, "^((?!part(?!0*1\.rar$)\d+\.rar$).)*\.(?:rar)$", RegexOptions.IgnoreCase) Then
+                        UnRARListBox.Items.Add(ListBoxArchives.Items(ArchiveIndex).ToString)
                     End If
                 End If
             End If
             ' Iszip is only ever set here, so one ZIP in the list affects error handling for every
             ' RAR that follows.
-            If ListBoxArchives.Items(Item1).ToString.ToLower.EndsWith(".zip") Then
+            If ListBoxArchives.Items(ArchiveIndex).ToString.ToLower.EndsWith(".zip") Then
                 Iszip = True
             End If
         Next
         Dim bFound As Boolean = False
         Dim foundpass As String = ""
 
-        For Item2 As Integer = 0 To UnRARListBox.Items.Count - 1
+        For RarIndex As Integer = 0 To UnRARListBox.Items.Count - 1
             ' Each archive starts with no password found and no retry.
             bFound = False
             _retrypass = False
             ' Archives are looked for in the folder of the current row's verification file, with
             ' quotes removed from the path.
-            Dim sFilename As String = IO.Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text.Replace("""", "")) & "\" & UnRARListBox.Items(Item2).ToString
+            Dim sFilename As String = IO.Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text.Replace("""", "")) & "\" & UnRARListBox.Items(RarIndex).ToString
 
             Try
                 d = New Decompressor(sFilename)
@@ -480,8 +480,8 @@ Partial Public Class Par2MultiChecker
                 ' The extraction target is the chosen base path plus, optionally, the set's folder
                 ' name or the archive name without its extension.
                 If (RARAppendFoldername) Then
-                    Dim Filenamepath As String = IO.Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text.Replace("""", ""))
-                    d.UnPackAll(ExtractPath & "\" & Path.GetFileName(Filenamepath))
+                    Dim Par2Folder As String = IO.Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text.Replace("""", ""))
+                    d.UnPackAll(ExtractPath & "\" & Path.GetFileName(Par2Folder))
                 ElseIf (RARAppendArchiveName) Then
                     d.UnPackAll(ExtractPath & "\" & Path.GetFileNameWithoutExtension(d.RARHeader.ArcName))
                 ElseIf (RARJustAsIs) Then
@@ -564,8 +564,8 @@ Partial Public Class Par2MultiChecker
                 End If
 
                 If (RARAppendFoldername) Then
-                    Dim Filenamepath As String = IO.Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text.Replace("""", ""))
-                    d.UnPackAll(ExtractPath & "\" & Path.GetFileName(Filenamepath))
+                    Dim Par2Folder As String = IO.Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text.Replace("""", ""))
+                    d.UnPackAll(ExtractPath & "\" & Path.GetFileName(Par2Folder))
                 ElseIf (RARAppendArchiveName) Then
                     d.UnPackAll(ExtractPath & "\" & Path.GetFileNameWithoutExtension(d.RARHeader.ArcName))
                 ElseIf (RARJustAsIs) Then
