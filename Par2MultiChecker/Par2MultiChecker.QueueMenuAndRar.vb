@@ -281,7 +281,7 @@ Partial Public Class Par2MultiChecker
         Par2TreeView.CollapseAll()
     End Sub
 
-    Private Sub ClearPrevoiusResultsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ContextMenuItem_ClearAllResults.Click
+    Private Sub ContextMenuItem_ClearAllResults_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ContextMenuItem_ClearAllResults.Click
         On Error Resume Next
         ' Results are reset only when neither worker is running. Rows whose file still exists go
         ' back to "Waiting...", and the rest are marked as not found.
