@@ -236,7 +236,7 @@ Partial Public Class Par2MultiChecker
         Par2ListView.SelectedItems(0).EnsureVisible()
 
         SetWindowTheme(Par2ListView.Handle, "explorer", Nothing)
-        SendMessage(Par2ListView.Handle, &H1036, &H10000, &H10000)
+        SendMessage(Par2ListView.Handle, LVM_SETEXTENDEDLISTVIEWSTYLE, LVS_EX.LVS_EX_DOUBLEBUFFER, LVS_EX.LVS_EX_DOUBLEBUFFER)
     End Sub
 #End Region
 
@@ -258,7 +258,7 @@ Partial Public Class Par2MultiChecker
         Par2ListView.SelectedItems(0).EnsureVisible()
 
         SetWindowTheme(Par2ListView.Handle, "explorer", Nothing)
-        SendMessage(Par2ListView.Handle, &H1036, &H10000, &H10000)
+        SendMessage(Par2ListView.Handle, LVM_SETEXTENDEDLISTVIEWSTYLE, LVS_EX.LVS_EX_DOUBLEBUFFER, LVS_EX.LVS_EX_DOUBLEBUFFER)
 
     End Sub
 #End Region
