@@ -69,9 +69,9 @@ Partial Public Class Par2MultiChecker
             ' Replace multiple white-spaces with a space.
             NewFileName = Regex.Replace(NewFileName, "\s+", " ", RegexOptions.IgnoreCase)
 
-            ' k keeps its leading dot, e.g. ".mkv", and is appended again after the name is
+            ' Extension keeps its leading dot, e.g. ".mkv", and is appended again after the name is
             ' cleaned.
-            Dim k As String = Path.GetExtension(r.FileName)
+            Dim Extension As String = Path.GetExtension(r.FileName)
 
             'Replace user characters with a space.
 
@@ -86,18 +86,18 @@ Partial Public Class Par2MultiChecker
             ' Example: "Show_Name-S01 02 (HD)" becomes "Show_Name S01.02 HD ". Underscore is a
             ' word character and stays, "-", "(" and ")" turn into spaces, and the digits split by
             ' a space join with a dot.
-            ExtractedAndRenamed = NewFileName + k
+            ExtractedAndRenamed = NewFileName + Extension
             Try
 
                 'Append List
                 If RARAppendFoldername = True Then
-                    Dim file2 As String = Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text.Replace("""", ""))
-                    Dim RenameFolder As String = ExtractingToDirectory & "\" & Path.GetFileName(file2) + "\"
+                    Dim SetFolder As String = Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text.Replace("""", ""))
+                    Dim RenameFolder As String = ExtractingToDirectory & "\" & Path.GetFileName(SetFolder) + "\"
                     If IsInsideFolder(RenameFolder, r.FileName) Then
                         ' RenameFile takes only the new name, so the file stays in its folder. An
                         ' entry that resolves outside RenameFolder is not renamed and only gets
                         ' the plain node.
-                        My.Computer.FileSystem.RenameFile(RenameFolder + r.FileName, NewFileName + k)
+                        My.Computer.FileSystem.RenameFile(RenameFolder + r.FileName, NewFileName + Extension)
                         Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewExtractedRenamed))
                     Else
                         Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewExtracted))
@@ -107,7 +107,7 @@ Partial Public Class Par2MultiChecker
                     Dim ArchiveName As String = d.RARHeader.ArcName
                     Dim RenameFolder As String = ExtractingToDirectory & "\" & Path.GetFileNameWithoutExtension(ArchiveName) + "\"
                     If IsInsideFolder(RenameFolder, r.FileName) Then
-                        My.Computer.FileSystem.RenameFile(RenameFolder + r.FileName, NewFileName + k)
+                        My.Computer.FileSystem.RenameFile(RenameFolder + r.FileName, NewFileName + Extension)
                         Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewExtractedRenamed))
                     Else
                         Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewExtracted))
@@ -116,7 +116,7 @@ Partial Public Class Par2MultiChecker
                 ElseIf RARJustAsIs = True Then
                     Dim RenameFolder As String = ExtractingToDirectory + "\"
                     If IsInsideFolder(RenameFolder, r.FileName) Then
-                        My.Computer.FileSystem.RenameFile(RenameFolder + r.FileName, NewFileName + k)
+                        My.Computer.FileSystem.RenameFile(RenameFolder + r.FileName, NewFileName + Extension)
                         Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewExtractedRenamed))
                     Else
                         Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewExtracted))
@@ -165,14 +165,14 @@ Partial Public Class Par2MultiChecker
             If Par2ListView.Items(Par2ItemsNumber).SubItems(5).Text = "OK" Then
 
                 If RARAutoExtract = True Then
-                    Dim file As String = Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text)
+                    Dim SetFolder As String = Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text)
                     ' Each "#" becomes a digit class and the whole list is one group, so
                     ' "S##E##|Part#" matches a folder path containing "S01E02" or "Part3". The
                     ' match runs on the directory path, not on archive names. An empty list gives
                     ' "()", which matches every path.
-                    Dim user_names As New System.Text.RegularExpressions.Regex("(" + RARAutoExtractNames.ToString.Replace("#", "\d").Trim + ")", RegexOptions.IgnoreCase)
+                    Dim AutoExtractPattern As New System.Text.RegularExpressions.Regex("(" + RARAutoExtractNames.ToString.Replace("#", "\d").Trim + ")", RegexOptions.IgnoreCase)
 
-                    If user_names.IsMatch(file) Then
+                    If AutoExtractPattern.IsMatch(SetFolder) Then
                         ExtractProccess()
                     End If
                 Else
@@ -233,10 +233,10 @@ Partial Public Class Par2MultiChecker
 
         Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("Extracting Complete.").ImageIndex = 29
 
-        Dim CrcErrorNode As TreeNode = Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("------------------------------------------------------------------------------------------------------------------------------------------------------")
-        CrcErrorNode.ImageIndex = 8
+        Dim SeparatorNode As TreeNode = Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("------------------------------------------------------------------------------------------------------------------------------------------------------")
+        SeparatorNode.ImageIndex = 8
 
-        If MainExpandScrollDetails = True Then CrcErrorNode.EnsureVisible()
+        If MainExpandScrollDetails = True Then SeparatorNode.EnsureVisible()
     End Sub
 
     Friend Sub TreeViewCRCError()
@@ -264,10 +264,10 @@ Partial Public Class Par2MultiChecker
 
         Try
             'Get the Drive String
-            Dim Driveparent As String = My.Computer.FileSystem.GetParentPath(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text)
-            Dim DriveErrors As DriveInfo = My.Computer.FileSystem.GetDriveInfo(Driveparent)
+            Dim ParentPath As String = My.Computer.FileSystem.GetParentPath(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text)
+            Dim Drive As DriveInfo = My.Computer.FileSystem.GetDriveInfo(ParentPath)
             ' Nothing is deleted when the set sits on a CD-ROM drive.
-            If DriveErrors.DriveType = IO.DriveType.CDRom Then Exit Sub
+            If Drive.DriveType = IO.DriveType.CDRom Then Exit Sub
 
 
             DeletingFilesCount = 0
@@ -340,8 +340,8 @@ Partial Public Class Par2MultiChecker
 
     Private Sub SmartArchivesExtractions()
 
-        Dim SmartExtractionsPausedNode As TreeNode = Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("Smart Extractions is Enabled")
-        SmartExtractionsPausedNode.ImageIndex = 27
+        Dim SmartExtractionsNode As TreeNode = Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("Smart Extractions is Enabled")
+        SmartExtractionsNode.ImageIndex = 27
     End Sub
 
 #End Region
@@ -379,10 +379,10 @@ Partial Public Class Par2MultiChecker
                 Par2TreeView.Invoke(New MethodInvoker(AddressOf SmartArchivesExtractions))
 
                 ' With auto-extract on, the same folder-name filter as ExtractRAR still applies.
-                Dim file As String = Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text)
-                Dim user_names As New System.Text.RegularExpressions.Regex("(" + RARAutoExtractNames.ToString.Replace("#", "\d").Trim + ")", RegexOptions.IgnoreCase)
+                Dim SetFolder As String = Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text)
+                Dim AutoExtractPattern As New System.Text.RegularExpressions.Regex("(" + RARAutoExtractNames.ToString.Replace("#", "\d").Trim + ")", RegexOptions.IgnoreCase)
 
-                If user_names.IsMatch(file) Then
+                If AutoExtractPattern.IsMatch(SetFolder) Then
                     ExtractProccess()
                 End If
 
@@ -453,7 +453,7 @@ Partial Public Class Par2MultiChecker
 
     End Sub
 
-    Public Sub UnzipFile(ByVal zips As String)
+    Public Sub UnzipFile(ByVal zipPath As String)
 
         Try
 
@@ -461,12 +461,12 @@ Partial Public Class Par2MultiChecker
             CurrentEntriesCount = 0
 
             Dim Destination As String
-            Dim filecount As Boolean
+            Dim HasEncryptedEntry As Boolean
             Dim Password_is_OK As Boolean
             Dim zip As String
             Dim e As ZipEntry
 
-            zip = zips
+            zip = zipPath
             ' The default is the folder of the file in column 2. The location flags may replace
             ' it, and when neither is set it stays.
             Destination = Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text) + "\"
@@ -485,7 +485,7 @@ Partial Public Class Par2MultiChecker
             If ZIPAppendFoldername = True Then
                 Destination = Destination + Path.GetFileName(Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text)) + "\"
             ElseIf ZIPAppendArchiveName = True Then
-                Destination = Destination + Path.GetFileNameWithoutExtension(zips) + "\"
+                Destination = Destination + Path.GetFileNameWithoutExtension(zipPath) + "\"
 
             ElseIf ZIPJustAsIs = True Then
                 Destination = Destination
@@ -493,9 +493,9 @@ Partial Public Class Par2MultiChecker
             End If
 
             Me.zipname = ""
-            zipname = Path.GetFileName(zips)
+            zipname = Path.GetFileName(zipPath)
 
-            filecount = False
+            HasEncryptedEntry = False
             Password_is_OK = False
 
             Using zipArchive As ZipFile = ZipFile.Read(zip)
@@ -506,7 +506,7 @@ Partial Public Class Par2MultiChecker
 
                     If e.IsDirectory = False Then
                         If e.UsesEncryption = True Then
-                            filecount = True
+                            HasEncryptedEntry = True
                             Exit For
                         End If
                     End If
@@ -515,8 +515,8 @@ Partial Public Class Par2MultiChecker
 
                 TotalEntriesCount = zipArchive.Entries.Count
 
-                ' This only picks the tree label; password handling is driven by filecount.
-                If ZipListBox.Items.Count > 0 AndAlso filecount = False Then
+                ' This only picks the tree label; password handling is driven by HasEncryptedEntry.
+                If ZipListBox.Items.Count > 0 AndAlso HasEncryptedEntry = False Then
                     ArchivesType = "( ZIP )"
                     Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewExtracting))
                 Else
@@ -553,9 +553,9 @@ Partial Public Class Par2MultiChecker
                         Me.Text = Me.Label_Progress.Text.Replace("Progress ", "").Replace(":", "-") + " " + Me.Label_Percent.Text + " Extracting - " + MeText
                         Me.SetProgressBarTask(Me.Handle, ThumbnailProgressState.Normal)
 
-                        ' filecount is true when any non-directory entry is encrypted; then every
+                        ' HasEncryptedEntry is true when any non-directory entry is encrypted; then every
                         ' entry goes through the password loop.
-                        If filecount = False Then
+                        If HasEncryptedEntry = False Then
                             e.Extract(Destination, ExtractExistingFileAction.OverwriteSilently)
                         Else
                             ' Passwords are split on "|" and tried in order, and the first one
@@ -591,7 +591,7 @@ Partial Public Class Par2MultiChecker
         Catch ex As Exception
 
             ' A zip that failed is recorded here so DeleteZipFiles leaves it on disk.
-            Me.ZipUndeleteListBox.Items.Add(Path.GetFileName(zips))
+            Me.ZipUndeleteListBox.Items.Add(Path.GetFileName(zipPath))
             ZIPErrors = True
 
             ' These compare the lowercased exception message, so the texts thrown in the password
@@ -670,9 +670,9 @@ Partial Public Class Par2MultiChecker
         Try
 
             'Get the Drive String
-            Dim Driveparent As String = My.Computer.FileSystem.GetParentPath(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text)
-            Dim DriveErrors As DriveInfo = My.Computer.FileSystem.GetDriveInfo(Driveparent)
-            If DriveErrors.DriveType = IO.DriveType.CDRom Then Exit Sub
+            Dim ParentPath As String = My.Computer.FileSystem.GetParentPath(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text)
+            Dim Drive As DriveInfo = My.Computer.FileSystem.GetDriveInfo(ParentPath)
+            If Drive.DriveType = IO.DriveType.CDRom Then Exit Sub
 
 
             DeletingFilesCount = 0
@@ -691,13 +691,13 @@ Partial Public Class Par2MultiChecker
 
 
                             Dim FilesPath As String = Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text)
-                            Dim RARToDelete As String = FilesPath + "\" + ListBoxArchives.Items(i).ToString
+                            Dim FileToDelete As String = FilesPath + "\" + ListBoxArchives.Items(i).ToString
 
                             Try
                                 If DeletePermanently = False Then
-                                    My.Computer.FileSystem.DeleteFile(RARToDelete, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
+                                    My.Computer.FileSystem.DeleteFile(FileToDelete, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
                                 Else
-                                    File.Delete(RARToDelete)
+                                    File.Delete(FileToDelete)
                                 End If
                                 DeletingFilesCount = DeletingFilesCount + 1
                             Catch ex As Exception
@@ -726,8 +726,8 @@ Partial Public Class Par2MultiChecker
 
     Private Sub Par2TreeViewStartSmartZIPExtractions()
 
-        Dim SmartExtractionsPausedNode As TreeNode = Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("Smart Extractions is Enabled")
-        SmartExtractionsPausedNode.ImageIndex = 27
+        Dim SmartExtractionsNode As TreeNode = Par2TreeView.Nodes(Par2ItemsNumber).Nodes.Add("Smart Extractions is Enabled")
+        SmartExtractionsNode.ImageIndex = 27
 
     End Sub
 
