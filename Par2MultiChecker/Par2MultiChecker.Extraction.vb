@@ -75,11 +75,9 @@ Partial Public Class Par2MultiChecker
 
             'Replace user characters with a space.
 
-            Dim RARCharacters As String = RARRenameExtractedFilesCharacters
-
             ' Each "|"-separated piece is matched literally, not as a pattern; empty pieces are
             ' dropped. This runs after spaces were collapsed, so it can leave double spaces.
-            For Each p As String In RARCharacters.Split(New [Char]() {"|"c}, StringSplitOptions.RemoveEmptyEntries)
+            For Each p As String In RARRenameExtractedFilesCharacters.Split(New [Char]() {"|"c}, StringSplitOptions.RemoveEmptyEntries)
                 NewFileName = NewFileName.Replace(p, " ")
             Next
 
@@ -104,8 +102,7 @@ Partial Public Class Par2MultiChecker
                     End If
 
                 ElseIf RARAppendArchiveName = True Then
-                    Dim ArchiveName As String = d.RARHeader.ArcName
-                    Dim RenameFolder As String = ExtractingToDirectory & "\" & Path.GetFileNameWithoutExtension(ArchiveName) + "\"
+                    Dim RenameFolder As String = ExtractingToDirectory & "\" & Path.GetFileNameWithoutExtension(d.RARHeader.ArcName) + "\"
                     If IsInsideFolder(RenameFolder, r.FileName) Then
                         My.Computer.FileSystem.RenameFile(RenameFolder + r.FileName, NewFileName + Extension)
                         Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewExtractedRenamed))
@@ -170,7 +167,7 @@ Partial Public Class Par2MultiChecker
                     ' "S##E##|Part#" matches a folder path containing "S01E02" or "Part3". The
                     ' match runs on the directory path, not on archive names. An empty list gives
                     ' "()", which matches every path.
-                    Dim AutoExtractPattern As New System.Text.RegularExpressions.Regex("(" + RARAutoExtractNames.ToString.Replace("#", "\d").Trim + ")", RegexOptions.IgnoreCase)
+                    Dim AutoExtractPattern As New System.Text.RegularExpressions.Regex("(" + RARAutoExtractNames.Replace("#", "\d").Trim + ")", RegexOptions.IgnoreCase)
 
                     If AutoExtractPattern.IsMatch(SetFolder) Then
                         ExtractProccess()
@@ -360,7 +357,6 @@ Partial Public Class Par2MultiChecker
 
 
             For i = 0 To ListBoxArchivesSmartExtractions.Items.Count - 1
-                Dim SmartOperationErrors As Regex = New Regex("Missing|Broken|Damaged", RegexOptions.IgnoreCase)
 
                 ' Only entries ending in a RAR volume extension count. One of them containing
                 ' "Missing : ", "Broken : " or "Damaged : " blocks extraction of the whole set.
@@ -380,7 +376,7 @@ Partial Public Class Par2MultiChecker
 
                 ' With auto-extract on, the same folder-name filter as ExtractRAR still applies.
                 Dim SetFolder As String = Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text)
-                Dim AutoExtractPattern As New System.Text.RegularExpressions.Regex("(" + RARAutoExtractNames.ToString.Replace("#", "\d").Trim + ")", RegexOptions.IgnoreCase)
+                Dim AutoExtractPattern As New System.Text.RegularExpressions.Regex("(" + RARAutoExtractNames.Replace("#", "\d").Trim + ")", RegexOptions.IgnoreCase)
 
                 If AutoExtractPattern.IsMatch(SetFolder) Then
                     ExtractProccess()
@@ -444,8 +440,7 @@ Partial Public Class Par2MultiChecker
 
                 If DeleteZip = True Then
                     ' DeleteZipFiles runs on the form's thread through Invoke.
-                    Dim DeleteZip As MethodInvoker = AddressOf DeleteZipFiles
-                    Me.Invoke(DeleteZip)
+                    Me.Invoke(New MethodInvoker(AddressOf DeleteZipFiles))
                 End If
             End If
 
@@ -463,10 +458,8 @@ Partial Public Class Par2MultiChecker
             Dim Destination As String
             Dim HasEncryptedEntry As Boolean
             Dim Password_is_OK As Boolean
-            Dim zip As String
             Dim e As ZipEntry
 
-            zip = zipPath
             ' The default is the folder of the file in column 2. The location flags may replace
             ' it, and when neither is set it stays.
             Destination = Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text) + "\"
@@ -498,7 +491,7 @@ Partial Public Class Par2MultiChecker
             HasEncryptedEntry = False
             Password_is_OK = False
 
-            Using zipArchive As ZipFile = ZipFile.Read(zip)
+            Using zipArchive As ZipFile = ZipFile.Read(zipPath)
 
                 AddHandler zipArchive.ExtractProgress, AddressOf MyExtractProgress
 
@@ -743,7 +736,6 @@ Partial Public Class Par2MultiChecker
 
 
             For i = 0 To ListBoxArchivesSmartExtractions.Items.Count - 1
-                Dim SmartOperationErrors As Regex = New Regex("Missing|Broken|Damaged", RegexOptions.IgnoreCase)
 
                 ' Same rule as the RAR check, but only for entries ending in ".zip".
                 If Regex.IsMatch(ListBoxArchivesSmartExtractions.Items(i).ToString, "(\.zip)$", RegexOptions.IgnoreCase) Then
