@@ -117,8 +117,7 @@ Public Class INIClass
         End If
         ' Nothing, not "", is required: an empty string would store an empty value instead of
         ' removing the key.
-        Dim NullValue As String = Nothing
-        API_Unicode.WritePrivateProfileString(SectionName, KeyName, NullValue, INIPath)
+        API_Unicode.WritePrivateProfileString(SectionName, KeyName, Nothing, INIPath)
     End Sub
 
     ''' <summary>
@@ -132,9 +131,7 @@ Public Class INIClass
             OpenError(INIErrors.INI_EFound)
             Exit Sub
         End If
-        Dim NullValue As String = Nothing
-        Dim NullSection As String = Nothing
-        API_Unicode.WritePrivateProfileString(SectionName, NullValue, NullSection, INIPath)
+        API_Unicode.WritePrivateProfileString(SectionName, Nothing, Nothing, INIPath)
     End Sub
 
     Public Shared Sub INIDelete_Ansi(ByVal INIPath As String, ByVal SectionName As String, ByVal KeyName As String)
@@ -145,8 +142,7 @@ Public Class INIClass
             OpenError(INIErrors.INI_EFound)
             Exit Sub
         End If
-        Dim NullValue As String = Nothing
-        API_Ansi.WritePrivateProfileString(SectionName, KeyName, NullValue, INIPath)
+        API_Ansi.WritePrivateProfileString(SectionName, KeyName, Nothing, INIPath)
     End Sub
 
     Public Shared Sub INIDelete_Ansi(ByVal INIPath As String, ByVal SectionName As String)
@@ -157,9 +153,7 @@ Public Class INIClass
             OpenError(INIErrors.INI_EFound)
             Exit Sub
         End If
-        Dim NullValue As String = Nothing
-        Dim NullSection As String = Nothing
-        API_Ansi.WritePrivateProfileString(SectionName, NullValue, NullSection, INIPath)
+        API_Ansi.WritePrivateProfileString(SectionName, Nothing, Nothing, INIPath)
     End Sub
 
     ''' <summary>
