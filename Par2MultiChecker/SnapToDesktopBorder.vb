@@ -37,10 +37,8 @@ Public Class SnapToDesktopBorder
     ''' coordinates; the window itself is not moved.
     ''' </summary>
     Public Sub SnapToControl(ByVal Control As Control)
-        Dim t As Control = Control
-
         Dim p As Point = New Point(0, 0)
-        p = t.PointToScreen(p)
+        p = Control.PointToScreen(p)
         Cursor.Position = p
     End Sub
 
