@@ -1,6 +1,6 @@
 Public Class DoneDialog
 
-    Private Sub Par2MulticheckerDoneDialog_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub DoneDialog_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         ' Match Par2MultiChecker's TopMost setting so this dialog is not left behind it when that
         ' window stays on top.
         If Par2MultiChecker.TopMost = True Then
