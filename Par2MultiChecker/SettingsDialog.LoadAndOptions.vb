@@ -37,7 +37,7 @@ Partial Public Class SettingsDialog
             My.Computer.Registry.ClassesRoot.Close()
             ' This runs in Finally, so the shell is notified even when only some keys were written
             ' or removed.
-            SHChangeNotify(&H8000000, 0, 0, 0)
+            SHChangeNotify(SHCNE_ASSOCCHANGED, SHCNF_IDLIST, 0, 0)
         End Try
     End Sub
     ''' <summary>
@@ -65,7 +65,7 @@ Partial Public Class SettingsDialog
 
         Finally
             My.Computer.Registry.ClassesRoot.Close()
-            SHChangeNotify(&H8000000, 0, 0, 0)
+            SHChangeNotify(SHCNE_ASSOCCHANGED, SHCNF_IDLIST, 0, 0)
         End Try
     End Sub
 
