@@ -118,8 +118,6 @@ Partial Public Class SettingsDialog
         Catch ex As Exception
         End Try
 
-        Dim i As Integer = 0
-
         Try
             If Par2MultiChecker.TopMost = True Then
                 Me.TopMost = True
@@ -206,7 +204,7 @@ Partial Public Class SettingsDialog
             Try
                 ListBox1.Items.Clear()
                 For index As Integer = 0 To Par2MultiChecker.ListBoxLogger.Items.Count - 1
-                    ListBox1.Items.Add(Par2MultiChecker.ListBoxLogger.Items(index.ToString))
+                    ListBox1.Items.Add(Par2MultiChecker.ListBoxLogger.Items(index))
                 Next
             Catch ex As Exception
             End Try
@@ -296,15 +294,13 @@ Partial Public Class SettingsDialog
         If Par2MultiChecker.IsPortable Then
             ReadGroupsNames = My.Computer.FileSystem.ReadAllText(My.Application.Info.DirectoryPath & "\GroupsName.txt")
         Else
-            Dim PathDF = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData)
-            ReadGroupsNames = My.Computer.FileSystem.ReadAllText(PathDF & "\Par2MultiChecker" & "\\" & "GroupsName.txt")
+            ReadGroupsNames = My.Computer.FileSystem.ReadAllText(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Par2MultiChecker" & "\\" & "GroupsName.txt")
         End If
 
-        Dim mys As String = ReadGroupsNames
         ' The format is names separated by ';', with a trailing ';' that leaves an empty last
         ' piece, which is filtered out below. A name that itself contains ';' comes back as
         ' several names.
-        Dim substrings As String() = mys.Split(";"c)
+        Dim substrings As String() = ReadGroupsNames.Split(";"c)
 
         For Each substring As String In substrings
             If substring <> "" AndAlso Not String.IsNullOrWhiteSpace(substring) Then
