@@ -132,41 +132,41 @@ Partial Public Class SettingsDialog
                 ' that exists decides it. If none of the extension keys exist, the buttons keep
                 ' whatever state they already had.
                 If My.Computer.Registry.ClassesRoot.OpenSubKey(".par2") IsNot Nothing Then
-                    Dim ClassKeyMain0 As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey("PAR2_Recovery_Volume\shell\open")
+                    Dim Par2OpenKey As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey("PAR2_Recovery_Volume\shell\open")
                     ' This text must stay identical to the open verb written in
                     ' CreateFileAssociation, or an existing association will not be recognised.
-                    If Not ClassKeyMain0 Is Nothing AndAlso ClassKeyMain0.GetValue("") = "&Open with Par2MultiChecker" Then
+                    If Not Par2OpenKey Is Nothing AndAlso Par2OpenKey.GetValue("") = "&Open with Par2MultiChecker" Then
                         Button_AssociateYes.Enabled = False
                         Button_AssociateNo.Enabled = True
                     Else
                         Button_AssociateYes.Enabled = True
                         Button_AssociateNo.Enabled = False
                     End If
-                    If ClassKeyMain0 IsNot Nothing Then ClassKeyMain0.Close()
+                    If Par2OpenKey IsNot Nothing Then Par2OpenKey.Close()
                 End If
 
                 If My.Computer.Registry.ClassesRoot.OpenSubKey(".sfv") IsNot Nothing Then
-                    Dim ClassKeyMain1 As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey("SFV_Checksum_File\shell\open")
-                    If Not ClassKeyMain1 Is Nothing AndAlso ClassKeyMain1.GetValue("") = "&Open with Par2MultiChecker" Then
+                    Dim SfvOpenKey As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey("SFV_Checksum_File\shell\open")
+                    If Not SfvOpenKey Is Nothing AndAlso SfvOpenKey.GetValue("") = "&Open with Par2MultiChecker" Then
                         Button_AssociateYes.Enabled = False
                         Button_AssociateNo.Enabled = True
                     Else
                         Button_AssociateYes.Enabled = True
                         Button_AssociateNo.Enabled = False
                     End If
-                    If ClassKeyMain1 IsNot Nothing Then ClassKeyMain1.Close()
+                    If SfvOpenKey IsNot Nothing Then SfvOpenKey.Close()
                 End If
 
                 If My.Computer.Registry.ClassesRoot.OpenSubKey(".md5") IsNot Nothing Then
-                    Dim ClassKeyMain2 As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey("MD5_Checksum_File\shell\open")
-                    If Not ClassKeyMain2 Is Nothing AndAlso ClassKeyMain2.GetValue("") = "&Open with Par2MultiChecker" Then
+                    Dim Md5OpenKey As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey("MD5_Checksum_File\shell\open")
+                    If Not Md5OpenKey Is Nothing AndAlso Md5OpenKey.GetValue("") = "&Open with Par2MultiChecker" Then
                         Button_AssociateYes.Enabled = False
                         Button_AssociateNo.Enabled = True
                     Else
                         Button_AssociateYes.Enabled = True
                         Button_AssociateNo.Enabled = False
                     End If
-                    If ClassKeyMain2 IsNot Nothing Then ClassKeyMain2.Close()
+                    If Md5OpenKey IsNot Nothing Then Md5OpenKey.Close()
 
                 End If
             Catch ex As Exception
@@ -193,8 +193,8 @@ Partial Public Class SettingsDialog
                 ' If the EnableLUA value is absent, GetValue returns 1, the value Windows assumes,
                 ' so UACIsEnabled becomes True. If the whole policy key is absent, GetValue
                 ' returns Nothing, which equals 0, so UACIsEnabled becomes False.
-                Dim ApplicationChecked As Object = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\Microsoft\Windows\CurrentVersion\Policies\System", "EnableLUA", 1)
-                If ApplicationChecked = 0 Then
+                Dim EnableLuaValue As Object = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\Microsoft\Windows\CurrentVersion\Policies\System", "EnableLUA", 1)
+                If EnableLuaValue = 0 Then
                     UACIsEnabled = False
                 Else
                     UACIsEnabled = True
