@@ -241,26 +241,26 @@ Partial Public Class SettingsDialog
             Dim stream As Stream
             Dim sr As StreamReader
 
-            Dim ReadHTML As String
+            Dim ReplyText As String
 
             stream = mywebclient.OpenRead(My.Settings.DownloadServer & "version.txt")
             sr = New StreamReader(stream)
-            ReadHTML = sr.ReadToEnd()
+            ReplyText = sr.ReadToEnd()
             ' Stored before the comparison, so the raw reply as received is what appears in the
             ' download link and the group text.
-            IsAvailableVersion = ReadHTML
+            IsAvailableVersion = ReplyText
             ' Only an exact text match counts as up to date. Any other reply, including one with a
             ' trailing newline or spaces, is treated as a new version.
-            If ReadHTML = "2.21" Then
+            If ReplyText = "2.21" Then
                 IsAvailable = False
             Else
                 sr.Close()
                 stream = mywebclient.OpenRead(My.Settings.DownloadServer & "versioninfo.txt")
                 sr = New StreamReader(stream)
-                ReadHTML = sr.ReadToEnd()
+                ReplyText = sr.ReadToEnd()
 
                 IsAvailable = True
-                IsAvailableVersionInfo = ReadHTML
+                IsAvailableVersionInfo = ReplyText
             End If
 
             stream.Close()
@@ -303,13 +303,13 @@ Partial Public Class SettingsDialog
         Button_CheckForUpdates.Text = "Download updates"
 
 
-        Dim MsgBoxCaption, MsgReplay As String
+        Dim MsgHeading, MsgText As String
         Dim dlgResult As DialogResult
 
-        MsgBoxCaption = "A new update is found: v" & IsAvailableVersion & vbNewLine & vbNewLine
-        MsgReplay = MsgBoxCaption & IsAvailableVersionInfo
+        MsgHeading = "A new update is found: v" & IsAvailableVersion & vbNewLine & vbNewLine
+        MsgText = MsgHeading & IsAvailableVersionInfo
 
-        dlgResult = MessageBox.Show(MsgReplay & vbNewLine & vbNewLine & _
+        dlgResult = MessageBox.Show(MsgText & vbNewLine & vbNewLine & _
                                     "Do you want to download it?", _
                                     "New Update!", _
                                     MessageBoxButtons.YesNo, _
@@ -496,7 +496,7 @@ Partial Public Class SettingsDialog
     ''' </returns>
     Function ShowErrors(ByVal TextBoxControl As System.Windows.Forms.Control, _
                         ByVal CheckBoxRadioButtonControl As System.Windows.Forms.Control, Optional CheckPath As Boolean = False) As Boolean
-        Dim CurrentStateFunction As Boolean = False
+        Dim OptionChecked As Boolean = False
 
         ' Fresh unchecked controls are used when the argument is of the other type. A control that
         ' is neither a CheckBox nor a RadioButton therefore reads as unchecked, and all errors are
@@ -506,13 +506,13 @@ Partial Public Class SettingsDialog
         If TypeOf CheckBoxRadioButtonControl Is CheckBox Then MyCheckBox = CheckBoxRadioButtonControl
         If TypeOf CheckBoxRadioButtonControl Is RadioButton Then MyRadioButton = CheckBoxRadioButtonControl
         If MyCheckBox.Checked Then
-            CurrentStateFunction = True
+            OptionChecked = True
         ElseIf MyRadioButton.Checked Then
-            CurrentStateFunction = True
+            OptionChecked = True
         End If
 
 
-        If CurrentStateFunction = True Then
+        If OptionChecked = True Then
             If String.IsNullOrEmpty(TextBoxControl.Text) Or String.IsNullOrWhiteSpace(TextBoxControl.Text) Then
                 ErrorAvailable = True
                 ErrorProvider1.SetIconPadding(TextBoxControl, 1)
