@@ -208,7 +208,7 @@ Partial Public Class SettingsDialog
             BackgroundWorker_Updates.RunWorkerAsync()
         ElseIf Button_CheckForUpdates.Text = "Download updates" Then
             Try
-                Process.Start("https://downloads.example/par2multichecker/download/Par2MultiChecker_v" & IsAvailableVersion & "_UE_setup.rar")
+                Process.Start("https://downloads.example/par2multichecker/download/Par2MultiChecker_v" & AvailableVersion & "_UE_setup.rar")
             Catch ex As Exception
                 MsgBox("Cannot open URL to download!" & vbNewLine & vbNewLine & _
                        "Please visit the site to download the new update.")
@@ -248,7 +248,7 @@ Partial Public Class SettingsDialog
             ReplyText = sr.ReadToEnd()
             ' Stored before the comparison, so the raw reply as received is what appears in the
             ' download link and the group text.
-            IsAvailableVersion = ReplyText
+            AvailableVersion = ReplyText
             ' Only an exact text match counts as up to date. Any other reply, including one with a
             ' trailing newline or spaces, is treated as a new version.
             If ReplyText = "2.21" Then
@@ -260,7 +260,7 @@ Partial Public Class SettingsDialog
                 ReplyText = sr.ReadToEnd()
 
                 IsAvailable = True
-                IsAvailableVersionInfo = ReplyText
+                AvailableVersionInfo = ReplyText
             End If
 
             stream.Close()
@@ -299,15 +299,15 @@ Partial Public Class SettingsDialog
 
         ' The button is re-enabled only here, now for the download action.
         Button_CheckForUpdates.Enabled = True
-        GroupBox_Updates.Text = "Updates : Found v" & IsAvailableVersion
+        GroupBox_Updates.Text = "Updates : Found v" & AvailableVersion
         Button_CheckForUpdates.Text = "Download updates"
 
 
         Dim MsgHeading, MsgText As String
         Dim dlgResult As DialogResult
 
-        MsgHeading = "A new update is found: v" & IsAvailableVersion & vbNewLine & vbNewLine
-        MsgText = MsgHeading & IsAvailableVersionInfo
+        MsgHeading = "A new update is found: v" & AvailableVersion & vbNewLine & vbNewLine
+        MsgText = MsgHeading & AvailableVersionInfo
 
         dlgResult = MessageBox.Show(MsgText & vbNewLine & vbNewLine & _
                                     "Do you want to download it?", _
@@ -317,7 +317,7 @@ Partial Public Class SettingsDialog
 
         If dlgResult = DialogResult.Yes Then
             Try
-                Process.Start("https://downloads.example/par2multichecker/download/Par2MultiChecker_v" & IsAvailableVersion & "_UE_setup.rar")
+                Process.Start("https://downloads.example/par2multichecker/download/Par2MultiChecker_v" & AvailableVersion & "_UE_setup.rar")
             Catch ex As Exception
                 MsgBox("Cannot open URL to download!" & vbNewLine & vbNewLine & _
                        "Please visit the site to download the new update.")

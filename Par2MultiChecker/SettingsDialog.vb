@@ -54,7 +54,7 @@ Partial Public Class SettingsDialog
     Dim RunAsAdmin As Boolean
 
     Dim IsAvailable As Boolean
-    Dim IsAvailableVersion As String
-    Dim IsAvailableVersionInfo As String
+    Dim AvailableVersion As String
+    Dim AvailableVersionInfo As String
     Dim ErrorAvailable As Boolean = False
 End Class
