@@ -570,7 +570,7 @@ Partial Public Class SettingsDialog
     ''' True if an error is available;
     ''' otherwise, False.
     ''' </returns>
-    Function ShowErrors2(ByVal TextBoxControl As System.Windows.Forms.Control, _
+    Function ShowClosingErrors(ByVal TextBoxControl As System.Windows.Forms.Control, _
                          ByVal CheckBoxControl As CheckBox, Optional CheckPath As Boolean = False) As Boolean
         ' Unchecked options are skipped entirely and leave any existing error icons as they are.
         If CheckBoxControl.Checked Then
@@ -599,8 +599,8 @@ Partial Public Class SettingsDialog
             End If
         End If
 
-        ' ShowErrors2 only ever sets ErrorAvailable and never clears it, so the field and the
-        ' result stay true if any earlier ShowErrors2 check in the same close failed.
+        ' ShowClosingErrors only ever sets ErrorAvailable and never clears it, so the field and the
+        ' result stay true if any earlier ShowClosingErrors check in the same close failed.
         Return ErrorAvailable
     End Function
 
@@ -722,17 +722,17 @@ Partial Public Class SettingsDialog
 
     Private Sub Par2MultiCheckerSettingsDialog_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ErrorAvailable = False
-        ShowErrors2(TextBox_Delete_UnwantedExtensions, CheckBox_Delete_UnwantedExtensions, False)
-        ShowErrors2(TextBox_Monitor_Path, CheckBox_Monitor_SearchPath, True)
+        ShowClosingErrors(TextBox_Delete_UnwantedExtensions, CheckBox_Delete_UnwantedExtensions, False)
+        ShowClosingErrors(TextBox_Monitor_Path, CheckBox_Monitor_SearchPath, True)
 
-        ShowErrors2(TextBox_RARExtraction_Contains, CheckBox_RARExtraction_AutoExtract, False)
-        ShowErrors2(TextBox_RARExtraction_Path, CheckBox_RARExtraction_AnotherPath, True)
-        ShowErrors2(TextBox_RARExtraction_UnwantedCharacters, CheckBox_RARExtraction_RenameExtractedFiles, False)
+        ShowClosingErrors(TextBox_RARExtraction_Contains, CheckBox_RARExtraction_AutoExtract, False)
+        ShowClosingErrors(TextBox_RARExtraction_Path, CheckBox_RARExtraction_AnotherPath, True)
+        ShowClosingErrors(TextBox_RARExtraction_UnwantedCharacters, CheckBox_RARExtraction_RenameExtractedFiles, False)
 
-        ShowErrors2(TextBox_FolderSettings_MovePath, CheckBox_FolderSettings_Move, True)
-        ShowErrors2(TextBox_FolderSettings_UnwantedCharacters, CheckBox_FolderSettings_UnwantedCharacters, False)
+        ShowClosingErrors(TextBox_FolderSettings_MovePath, CheckBox_FolderSettings_Move, True)
+        ShowClosingErrors(TextBox_FolderSettings_UnwantedCharacters, CheckBox_FolderSettings_UnwantedCharacters, False)
 
-        ' The flag is reset above, so it holds only what the ShowErrors2 calls found now.
+        ' The flag is reset above, so it holds only what the ShowClosingErrors calls found now.
         If ErrorAvailable = True Then e.Cancel = True
         If EmptyValue = True Then
             Label_Errors.Visible = True
