@@ -215,7 +215,7 @@ Partial Public Class SettingsDialog
         End If
     End Sub
 
-    Private Sub RadioButton_Join_OverwriteRename_Overwrite_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton_Join_OverwriteRename_Overwrite.Click
+    Private Sub RadioButton_Join_OverwriteRename_Overwrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton_Join_OverwriteRename_Overwrite.Click
         ' Handles Click, not CheckedChanged, so setting Checked from code never prompts. By the
         ' time Click fires the button is already checked, and answering No moves the selection
         ' back to Skip.
@@ -239,7 +239,7 @@ Partial Public Class SettingsDialog
     ''' check. JoinOverwrite is only right if the newly checked button's event runs after its
     ''' sibling's.
     ''' </summary>
-    Private Sub RadioButton_Join_OverwriteRename_Overwrite_CheckedChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton_Join_OverwriteRename_Overwrite.CheckedChanged
+    Private Sub RadioButton_Join_OverwriteRename_Overwrite_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton_Join_OverwriteRename_Overwrite.CheckedChanged
         Par2MultiChecker.JoinSplitedFiles.JoinOverwrite = Par2MultiChecker.JoinSplitedFiles.JoinMethod.Overwrite
     End Sub
 
