@@ -30,7 +30,6 @@ Partial Public Class SettingsDialog
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Dim INI As New INIClass
     Dim EmptyValue As Boolean
     ''' <summary>
     ''' The native signature takes two 32-bit values (LONG, UINT) and two pointers, so the event and
