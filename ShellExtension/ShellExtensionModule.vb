@@ -88,11 +88,11 @@ Module ShellExtensionModule
             ' Expects libname, executable path, then Register or Unregister. With "GUI" alone,
             ' registershellext stays Nothing, so nothing is registered after the dialog.
             If My.Application.CommandLineArgs.Count = 3 Then
-                libname = My.Application.CommandLineArgs.Item(0).ToString
-                executablepath = My.Application.CommandLineArgs.Item(1).ToString
-                registershellext = My.Application.CommandLineArgs.Item(2).ToString
+                libname = My.Application.CommandLineArgs.Item(0)
+                executablepath = My.Application.CommandLineArgs.Item(1)
+                registershellext = My.Application.CommandLineArgs.Item(2)
             ElseIf My.Application.CommandLineArgs.Count = 1 Then
-                If My.Application.CommandLineArgs.Item(0).ToString = "GUI" Then
+                If My.Application.CommandLineArgs.Item(0) = "GUI" Then
                     My.Forms.ShellExtension.ShowDialog()
                 End If
             Else
