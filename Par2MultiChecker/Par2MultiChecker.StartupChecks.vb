@@ -1,7 +1,6 @@
 Imports Ionic.Zip
 Imports System.IO
 Imports System.Runtime.InteropServices
-Imports Par2MultiChecker.Win7ProgressBar
 Imports System.Security.Cryptography
 Imports System.Text
 
