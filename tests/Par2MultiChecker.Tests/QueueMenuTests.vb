@@ -48,7 +48,7 @@ Public Class QueueMenuTests
             Assert.All(urls, Sub(u) Assert.Contains("?q=Show.Name&", u))
             app.Form.ContextMenuItem_BrowseLocation.PerformClick()
             Dim log As String = Path.Combine(app.Data, "explorer.log")
-            Assert.True(App.RunUntil(Function() IO.File.Exists(log), 20))
+            Assert.True(App.RunUntil(Function() IO.File.Exists(log) AndAlso New IO.FileInfo(log).Length > 0, 20))
             Assert.Equal("/select," & file, IO.File.ReadAllText(log).Trim())
         End Using
     End Sub
