@@ -55,15 +55,15 @@ Verify()
 					 ' or 8; on other versions nothing is logged between the separators.
 					 If GetOSName.Contains("Windows 7") = True Or GetOSName.Contains("Windows Vista") = True Or GetOSName.Contains("Windows 8") = True Then
 
-                             Dim INSTALL_Identity As System.Security.Principal.WindowsIdentity = System.Security.Principal.WindowsIdentity.GetCurrent()
-                             Dim INSTALL_Principal As System.Security.Principal.WindowsPrincipal = New System.Security.Principal.WindowsPrincipal(INSTALL_Identity)
+                             Dim currentIdentity As System.Security.Principal.WindowsIdentity = System.Security.Principal.WindowsIdentity.GetCurrent()
+                             Dim currentPrincipal As System.Security.Principal.WindowsPrincipal = New System.Security.Principal.WindowsPrincipal(currentIdentity)
 
-                             If INSTALL_Principal.IsInRole(System.Security.Principal.WindowsBuiltInRole.Administrator) Then
+                             If currentPrincipal.IsInRole(System.Security.Principal.WindowsBuiltInRole.Administrator) Then
 							 '------------------------------------------------------------------------------------------------------------------------------
-                                Dim p = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\Microsoft\Windows\CurrentVersion\Policies\System", "EnableLUA", "Default Value")
+                                Dim enableLua = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\Microsoft\Windows\CurrentVersion\Policies\System", "EnableLUA", "Default Value")
                                 ' An EnableLUA value of 0 means UAC is turned off; any other value
                                 ' is logged as a plain admin run.
-                                If Not (p = 0) Then
+                                If Not (enableLua = 0) Then
                                     ListBoxLogger.Items.Add("Running as Admin...")
                                 Else
                                     ListBoxLogger.Items.Add("Running as Admin ( UAC is Disabled )")
@@ -414,17 +414,17 @@ Verify()
 
             Dim reader As StreamReader
             Dim stream As Stream
-            Dim temp   As String
+            Dim serverText As String
 
                 stream = wc.OpenRead(My.Settings.UpdateServer & "version.txt")
             reader     = New StreamReader(stream)
-            temp       = reader.ReadToEnd()
+            serverText = reader.ReadToEnd()
 
-                IsAvailableVersion = temp
+                IsAvailableVersion = serverText
 
             ' The check is an exact string match, so any reply other than "2.21", including one
             ' with a trailing line break, is treated as an update.
-            If temp = "2.21" Then
+            If serverText = "2.21" Then
             IsAvailable = False
             Else
 
@@ -432,10 +432,10 @@ Verify()
             reader.Close()
             stream = wc.OpenRead(My.Settings.UpdateServer & "versioninfo.txt")
             reader = New StreamReader(stream)
-            temp = reader.ReadToEnd()
+            serverText = reader.ReadToEnd()
 
             IsAvailable     = True
-            IsAvailableVersionInfo = temp
+            IsAvailableVersionInfo = serverText
 
             End If
 
@@ -455,8 +455,8 @@ Verify()
         If IsAvailable = True Then
 
         Dim DownloadNowYN As DialogResult
-        Dim canDownload = "A new update is found: v" & IsAvailableVersion & vbCrLf & vbCrLf & IsAvailableVersionInfo
-            DownloadNowYN = MessageBox.Show(canDownload & vbCrLf & vbCrLf & "Do you want to download it?", "New Update!", MessageBoxButtons.YesNo, MessageBoxIcon.Information)
+        Dim updateMessage = "A new update is found: v" & IsAvailableVersion & vbCrLf & vbCrLf & IsAvailableVersionInfo
+            DownloadNowYN = MessageBox.Show(updateMessage & vbCrLf & vbCrLf & "Do you want to download it?", "New Update!", MessageBoxButtons.YesNo, MessageBoxIcon.Information)
 
         If DownloadNowYN = vbYes Then
 
