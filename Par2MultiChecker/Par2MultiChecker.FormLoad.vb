@@ -480,36 +480,36 @@ Verify()
     ''' The taskbar button mirrors the in-window bar. Error, Normal and Paused also copy the bar's
     ''' current Value and Maximum, while Indeterminate and NoProgress send no value.
     ''' </summary>
-    Private Sub SetProgressBarTask(ByVal handle As IntPtr, ByVal Type As WinTaskbar.Controls.ThumbnailProgressState)
+    Private Sub SetProgressBarTask(ByVal handle As IntPtr, ByVal progressState As WinTaskbar.Controls.ThumbnailProgressState)
     ' A failing taskbar or progress bar call is skipped, so the remaining calls and the repaint
     ' still run.
     On Error Resume Next
 
     If EnableTaskBar = True Then
 
-      Select Case Type
+      Select Case progressState
         Case WinTaskbar.Controls.ThumbnailProgressState.Error
 
-            WinTaskbar.Controls.Windows7Taskbar.SetProgressState(handle, Type)
+            WinTaskbar.Controls.Windows7Taskbar.SetProgressState(handle, progressState)
             WinTaskbar.Controls.Windows7Taskbar.SetProgressValue(handle, (ProgressBar_Progress.Value), (ProgressBar_Progress.Maximum))
 
             WinTaskbar.Controls.Windows7Taskbar.SetProgressBarState(ProgressBar_Progress.Handle, WinTaskbar.Controls.ProgressBarState.Error)
         Case WinTaskbar.Controls.ThumbnailProgressState.Indeterminate
-            WinTaskbar.Controls.Windows7Taskbar.SetProgressState(handle, Type)
+            WinTaskbar.Controls.Windows7Taskbar.SetProgressState(handle, progressState)
 
             ' The in-window bar has only Normal, Error and Paused colours, so Indeterminate is
             ' shown as Normal.
             WinTaskbar.Controls.Windows7Taskbar.SetProgressBarState(ProgressBar_Progress.Handle, WinTaskbar.Controls.ProgressBarState.Normal)
         Case WinTaskbar.Controls.ThumbnailProgressState.NoProgress
 
-            WinTaskbar.Controls.Windows7Taskbar.SetProgressState(handle, Type)
+            WinTaskbar.Controls.Windows7Taskbar.SetProgressState(handle, progressState)
             WinTaskbar.Controls.Windows7Taskbar.SetProgressBarState(ProgressBar_Progress.Handle, WinTaskbar.Controls.ProgressBarState.Normal)
         Case WinTaskbar.Controls.ThumbnailProgressState.Normal
-            WinTaskbar.Controls.Windows7Taskbar.SetProgressState(handle, Type)
+            WinTaskbar.Controls.Windows7Taskbar.SetProgressState(handle, progressState)
             WinTaskbar.Controls.Windows7Taskbar.SetProgressValue(handle, (ProgressBar_Progress.Value), (ProgressBar_Progress.Maximum))
             WinTaskbar.Controls.Windows7Taskbar.SetProgressBarState(ProgressBar_Progress.Handle, WinTaskbar.Controls.ProgressBarState.Normal)
         Case WinTaskbar.Controls.ThumbnailProgressState.Paused
-            WinTaskbar.Controls.Windows7Taskbar.SetProgressState(handle, Type)
+            WinTaskbar.Controls.Windows7Taskbar.SetProgressState(handle, progressState)
             WinTaskbar.Controls.Windows7Taskbar.SetProgressValue(handle, (ProgressBar_Progress.Value), (ProgressBar_Progress.Maximum))
             WinTaskbar.Controls.Windows7Taskbar.SetProgressBarState(ProgressBar_Progress.Handle, WinTaskbar.Controls.ProgressBarState.Paused)
       End Select
@@ -517,10 +517,10 @@ Verify()
     Else
 
       ' With the taskbar turned off, its progress is always cleared, and only the in-window bar
-      ' colour follows Type.
+      ' colour follows progressState.
       WinTaskbar.Controls.Windows7Taskbar.SetProgressState(handle, WinTaskbar.Controls.ThumbnailProgressState.NoProgress)
 
-      Select Case Type
+      Select Case progressState
         Case WinTaskbar.Controls.ThumbnailProgressState.Error
             WinTaskbar.Controls.Windows7Taskbar.SetProgressBarState(ProgressBar_Progress.Handle, WinTaskbar.Controls.ProgressBarState.Error)
         Case WinTaskbar.Controls.ThumbnailProgressState.Indeterminate
