@@ -139,9 +139,9 @@ Verify()
     ' Only the first character of the version string is read; major version 6 is Vista.
     If Val(My.Computer.Info.OSVersion.Substring (0, 1)) >= 6 Then
     VistaThemes.SetWindowTheme(Par2ListView.Handle, "explorer", vbNullString)
-    VistaThemes.SendMessage(Par2ListView.Handle, &H1036, &H10000, &H10000)
+    VistaThemes.SendMessage(Par2ListView.Handle, VistaThemes.LVM_SETEXTENDEDLISTVIEWSTYLE, VistaThemes.LVS_EX.LVS_EX_DOUBLEBUFFER, VistaThemes.LVS_EX.LVS_EX_DOUBLEBUFFER)
     VistaThemes.SetWindowTheme(Par2TreeView.Handle, "explorer", vbNullString)
-    VistaThemes.SendMessage(Par2TreeView.Handle, &H1036, &H10000, &H10000)
+    VistaThemes.SendMessage(Par2TreeView.Handle, VistaThemes.LVM_SETEXTENDEDLISTVIEWSTYLE, VistaThemes.LVS_EX.LVS_EX_DOUBLEBUFFER, VistaThemes.LVS_EX.LVS_EX_DOUBLEBUFFER)
     End If
 
                              LoadCheckState(SettingsDialog.CheckBox_GUI_DragDropAll                          , "MainSettings")

@@ -216,7 +216,7 @@ Partial Public Class Par2MultiChecker
     Protected Overrides Sub WndProc(ByRef m As Message)
 
         Select Case m.Msg
-            Case &H46
+            Case SnapToDesktopBorder.WM_WINDOWPOSCHANGING
                 If SnapToDesktopScreen = True Then
                     ' Snapping edits the data at LParam, and the base WndProc always runs
                     ' afterwards, so default handling sees the adjusted position.
