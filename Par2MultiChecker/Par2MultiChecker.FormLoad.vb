@@ -458,7 +458,7 @@ Verify()
         Dim updateMessage = "A new update is found: v" & IsAvailableVersion & vbCrLf & vbCrLf & IsAvailableVersionInfo
             DownloadNowYN = MessageBox.Show(updateMessage & vbCrLf & vbCrLf & "Do you want to download it?", "New Update!", MessageBoxButtons.YesNo, MessageBoxIcon.Information)
 
-        If DownloadNowYN = vbYes Then
+        If DownloadNowYN = Windows.Forms.DialogResult.Yes Then
 
             Try
             ' The version text from the server becomes part of the file name, e.g. "2.30" gives
