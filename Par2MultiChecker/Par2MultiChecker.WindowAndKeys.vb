@@ -155,16 +155,9 @@ Partial Public Class Par2MultiChecker
                 File = Path.GetFileName(FilePath)
                 FolderPath = Path.GetDirectoryName(FilePath)
 
-                Dim ReplacedTxt As String
-
-                Dim FolderPathInfo As DirectoryInfo
-                FolderPathInfo = New DirectoryInfo(FolderPath)
-
-                ReplacedTxt = ("\")
-
                 ' DirectoryInfo.Name of a root such as C:\ keeps its backslash. Removing it keeps
                 ' the join to a single separator.
-                Folder = FolderPathInfo.Name.Replace(ReplacedTxt, "")
+                Folder = New DirectoryInfo(FolderPath).Name.Replace("\", "")
 
                 ' A tree node is renamed only while its text still equals the list item text, so
                 ' nodes the user renamed elsewhere stay as they are. Tree node i must belong to
@@ -189,14 +182,7 @@ Partial Public Class Par2MultiChecker
                 File = Path.GetFileName(FilePath)
                 FolderPath = Path.GetDirectoryName(FilePath)
 
-                Dim ReplacedTxt As String
-
-                Dim FolderPathInfo As DirectoryInfo
-                FolderPathInfo = New DirectoryInfo(FolderPath)
-
-                ReplacedTxt = ("\")
-
-                Folder = FolderPathInfo.Name.Replace(ReplacedTxt, "")
+                Folder = New DirectoryInfo(FolderPath).Name.Replace("\", "")
 
                 If Par2ListView.Items(j).Text = Par2TreeView.Nodes(j).Text Then
                     Par2TreeView.Nodes(j).Text = Par2TreeView.Nodes(j).Text.Replace(Folder & "\", "")
