@@ -48,8 +48,8 @@ Partial Public Class Par2MultiChecker
         ' The policy has to be set before Thread.CurrentPrincipal is read; otherwise the principal
         ' is not a WindowsPrincipal and the cast below fails.
         AppDomain.CurrentDomain.SetPrincipalPolicy(PrincipalPolicy.WindowsPrincipal)
-        Dim Id As WindowsPrincipal = CType(Thread.CurrentPrincipal, WindowsPrincipal)
-        If Id.IsInRole(WindowsBuiltInRole.Administrator) Then
+        Dim userPrincipal As WindowsPrincipal = CType(Thread.CurrentPrincipal, WindowsPrincipal)
+        If userPrincipal.IsInRole(WindowsBuiltInRole.Administrator) Then
             Result = True
         End If
         Return Result
@@ -196,7 +196,7 @@ Partial Public Class Par2MultiChecker
 
     Public Function GetOSRAM() As String
 
-        Dim OSName As String = ""
+        Dim visibleMemorySize As String = ""
 
         Using win32_OperatingSystem = New Management.ManagementClass("Win32_OperatingSystem")
             Try
@@ -204,37 +204,37 @@ Partial Public Class Par2MultiChecker
                     For Each Prop_Data As PropertyData In W32_part.Properties
                         ' WMI reports this in kilobytes, e.g. 8388608 means 8 GiB.
                         If Prop_Data.Name = "TotalVisibleMemorySize" Then
-                            OSName = Prop_Data.Value.ToString
+                            visibleMemorySize = Prop_Data.Value.ToString
                             Exit For
                         End If
                     Next
                 Next
             Catch
-                OSName = String.Empty
+                visibleMemorySize = String.Empty
             End Try
         End Using
-        Return OSName
+        Return visibleMemorySize
     End Function
 
     Public Function GetOSVer() As String
 
-        Dim OSName As String = ""
+        Dim osVersion As String = ""
 
         Using win32_OperatingSystem = New Management.ManagementClass("Win32_OperatingSystem")
             Try
                 For Each W32_part As ManagementObject In win32_OperatingSystem.GetInstances
                     For Each Prop_Data As PropertyData In W32_part.Properties
                         If Prop_Data.Name = "Version" Then
-                            OSName = Prop_Data.Value.ToString
+                            osVersion = Prop_Data.Value.ToString
                             Exit For
                         End If
                     Next
                 Next
             Catch
-                OSName = String.Empty
+                osVersion = String.Empty
             End Try
         End Using
-        Return OSName
+        Return osVersion
     End Function
 
     Public Shared Function GetWindowsInstallationDate() As String
