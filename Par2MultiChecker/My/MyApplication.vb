@@ -23,15 +23,15 @@ Namespace My
                     My.Forms.Par2MultiChecker.ListBoxDropped.Items.Clear()
                     My.Forms.Par2MultiChecker.ListBoxPar2Draged.Items.Clear()
 
-                    For Each files As String In e.CommandLine
-                        If System.IO.File.Exists(files) Or (System.IO.Directory.Exists(files)) Then
-                            My.Forms.Par2MultiChecker.ListBoxDropped.Items.Add(files)
+                    For Each argument As String In e.CommandLine
+                        If System.IO.File.Exists(argument) Or (System.IO.Directory.Exists(argument)) Then
+                            My.Forms.Par2MultiChecker.ListBoxDropped.Items.Add(argument)
                         Else
                             ' An argument that is neither an existing file nor folder is split on
                             ' semicolons, so one argument can carry several paths. Empty pieces
                             ' are skipped, and the pieces are added unchecked.
-                            For Each files2 As String In files.Split(";"c)
-                                If files2 <> "" Then My.Forms.Par2MultiChecker.ListBoxDropped.Items.Add(files2)
+                            For Each pathPart As String In argument.Split(";"c)
+                                If pathPart <> "" Then My.Forms.Par2MultiChecker.ListBoxDropped.Items.Add(pathPart)
                             Next
                         End If
                     Next
