@@ -339,9 +339,8 @@ Verify()
                                      If File.Exists(arg) Or Directory.Exists(arg) Then
                                          ListBoxDropped.Items.Add(arg)
                                      Else
-                                         Dim Lines = arg.Split(";")
-                                         For Each line In Lines
-                                             If Not line = "" Then ListBoxDropped.Items.Add(line)
+                                         For Each pathPart In arg.Split(";")
+                                             If Not pathPart = "" Then ListBoxDropped.Items.Add(pathPart)
                                          Next
                                      End If
                                  Next
