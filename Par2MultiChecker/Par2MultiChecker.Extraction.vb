@@ -102,7 +102,7 @@ Partial Public Class Par2MultiChecker
                     End If
 
                 ElseIf RARAppendArchiveName = True Then
-                    Dim RenameFolder As String = ExtractingToDirectory & "\" & Path.GetFileNameWithoutExtension(d.RARHeader.ArcName) + "\"
+                    Dim RenameFolder As String = ExtractingToDirectory & "\" & Path.GetFileNameWithoutExtension(RarDecompressor.RARHeader.ArcName) + "\"
                     If IsInsideFolder(RenameFolder, r.FileName) Then
                         My.Computer.FileSystem.RenameFile(RenameFolder + r.FileName, NewFileName + Extension)
                         Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewExtractedRenamed))

@@ -367,7 +367,7 @@ Partial Public Class Par2MultiChecker
             ArchiveCRCErrors = "Extracting skipped by user!"
             Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewCRCError))
             bDisposition = Decompressor.RarDisposition.OP_CANCEL
-            d = Nothing
+            RarDecompressor = Nothing
         End If
 
     End Sub
@@ -431,19 +431,19 @@ Partial Public Class Par2MultiChecker
             Dim sFilename As String = IO.Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text.Replace("""", "")) & "\" & UnRARListBox.Items(RarIndex).ToString
 
             Try
-                d = New Decompressor(sFilename)
+                RarDecompressor = New Decompressor(sFilename)
                 ' A non-empty nonPassError counts as failure, both before and after the password
                 ' search.
-                If Not (d.nonPassError = "") Then
-                    Throw New Exception(d.nonPassError)
+                If Not (RarDecompressor.nonPassError = "") Then
+                    Throw New Exception(RarDecompressor.nonPassError)
                 End If
 
-                If d.IsRarPassworded Then
+                If RarDecompressor.IsRarPassworded Then
                     ' Try each password of the list
                     For Each pass As String In RARPassList.Split("|"c)
-                        d = New Decompressor(sFilename, pass)
+                        RarDecompressor = New Decompressor(sFilename, pass)
                         ' if success break the loop..
-                        If d.RARTotalFiles > 0 Then
+                        If RarDecompressor.RARTotalFiles > 0 Then
                             foundpass = pass
                             bFound = True
                             Exit For
@@ -456,19 +456,19 @@ Partial Public Class Par2MultiChecker
                     End If
                 End If
 
-                If Not (d.nonPassError = "") Then
-                    Throw New Exception(d.nonPassError)
+                If Not (RarDecompressor.nonPassError = "") Then
+                    Throw New Exception(RarDecompressor.nonPassError)
                 End If
 
                 If UnRARListBox.Items.Count > 0 Then
-                    ArchivesType = If(d.IsRarPassworded = False, "( RAR )", "( RAR ~ Passworded )")
+                    ArchivesType = If(RarDecompressor.IsRarPassworded = False, "( RAR )", "( RAR ~ Passworded )")
                     Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewExtracting))
                 End If
 
                 ' Hook the OnUnpack event to Unpacked
-                AddHandler d.OnUnpack, AddressOf Unpacked
+                AddHandler RarDecompressor.OnUnpack, AddressOf Unpacked
                 ' Hook the Unpacking event to InProgress
-                AddHandler d.Unpacking, AddressOf InProgress
+                AddHandler RarDecompressor.Unpacking, AddressOf InProgress
 
                 Dim ExtractPath As String = ""
                 If (RARExtractSameLocation) Then
@@ -481,11 +481,11 @@ Partial Public Class Par2MultiChecker
                 ' name or the archive name without its extension.
                 If (RARAppendFoldername) Then
                     Dim Par2Folder As String = IO.Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text.Replace("""", ""))
-                    d.UnPackAll(ExtractPath & "\" & Path.GetFileName(Par2Folder))
+                    RarDecompressor.UnPackAll(ExtractPath & "\" & Path.GetFileName(Par2Folder))
                 ElseIf (RARAppendArchiveName) Then
-                    d.UnPackAll(ExtractPath & "\" & Path.GetFileNameWithoutExtension(d.RARHeader.ArcName))
+                    RarDecompressor.UnPackAll(ExtractPath & "\" & Path.GetFileNameWithoutExtension(RarDecompressor.RARHeader.ArcName))
                 ElseIf (RARJustAsIs) Then
-                    d.UnPackAll(ExtractPath)
+                    RarDecompressor.UnPackAll(ExtractPath)
                 End If
 
                 ' A skip or cancel stops the unpacking in InProgress: an error, not an extraction.
@@ -503,7 +503,7 @@ Partial Public Class Par2MultiChecker
                 ' extraction per stored password and reports its own error. Continue For keeps the
                 ' generic error branch from counting it twice.
                 _retrypass = False
-                If d.IsRarPassworded Then
+                If RarDecompressor.IsRarPassworded Then
                     Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewExtractingRetryPass))
                     If (RetryPass(sFilename)) Then
                         Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewExtractingDone))
@@ -521,7 +521,7 @@ Partial Public Class Par2MultiChecker
                         ExtractedFailedRARCount += 1
                         Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewCRCError))
                     End If
-                    d = Nothing
+                    RarDecompressor = Nothing
                 End If
             End Try
         Next
@@ -551,11 +551,11 @@ Partial Public Class Par2MultiChecker
 
         For Each pass As String In RARPassList.Split("|"c)
             Try
-                d = New Decompressor(RARFile, pass)
+                RarDecompressor = New Decompressor(RARFile, pass)
                 ' Hook the OnUnpack event to Unpacked
-                AddHandler d.OnUnpack, AddressOf Unpacked
+                AddHandler RarDecompressor.OnUnpack, AddressOf Unpacked
                 ' Hook the Unpacking event to InProgress
-                AddHandler d.Unpacking, AddressOf InProgress
+                AddHandler RarDecompressor.Unpacking, AddressOf InProgress
                 Dim ExtractPath As String = ""
                 If (RARExtractSameLocation) Then
                     ExtractPath = IO.Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text.Replace("""", ""))
@@ -565,11 +565,11 @@ Partial Public Class Par2MultiChecker
 
                 If (RARAppendFoldername) Then
                     Dim Par2Folder As String = IO.Path.GetDirectoryName(Par2ListView.Items(Par2ItemsNumber).SubItems(2).Text.Replace("""", ""))
-                    d.UnPackAll(ExtractPath & "\" & Path.GetFileName(Par2Folder))
+                    RarDecompressor.UnPackAll(ExtractPath & "\" & Path.GetFileName(Par2Folder))
                 ElseIf (RARAppendArchiveName) Then
-                    d.UnPackAll(ExtractPath & "\" & Path.GetFileNameWithoutExtension(d.RARHeader.ArcName))
+                    RarDecompressor.UnPackAll(ExtractPath & "\" & Path.GetFileNameWithoutExtension(RarDecompressor.RARHeader.ArcName))
                 ElseIf (RARJustAsIs) Then
-                    d.UnPackAll(ExtractPath)
+                    RarDecompressor.UnPackAll(ExtractPath)
                 End If
                 If eDataIsAborted Or OperationSkipped Then
                     ARCHIVE_ERROR = True
@@ -592,7 +592,7 @@ Partial Public Class Par2MultiChecker
             ArchiveCRCErrors = "RAR " & _retrypasserror & "! ( Bad Rar\Pass )"
             ExtractedFailedRARCount += 1
             Par2TreeView.Invoke(New MethodInvoker(AddressOf TreeViewCRCError))
-            d = Nothing
+            RarDecompressor = Nothing
         End If
         Return False
     End Function

@@ -209,7 +209,7 @@ Partial Public Class Par2MultiChecker
     ''' This starts as Nothing. Any code that uses it must first check that an instance was
     ''' assigned, or the call raises a NullReferenceException.
     ''' </summary>
-    Dim d As Decompressor = Nothing
+    Dim RarDecompressor As Decompressor = Nothing
     Dim UnRARListBox As New System.Windows.Forms.ListBox
     Private ExtractedRARCount As Integer
     Private ErrorsNum As Integer
