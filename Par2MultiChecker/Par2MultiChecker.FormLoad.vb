@@ -419,7 +419,7 @@ Verify()
             reader     = New StreamReader(stream)
             serverText = reader.ReadToEnd()
 
-                IsAvailableVersion = serverText
+                AvailableVersion = serverText
 
             ' The check is an exact string match, so any reply other than "2.21", including one
             ' with a trailing line break, is treated as an update.
@@ -434,7 +434,7 @@ Verify()
             serverText = reader.ReadToEnd()
 
             IsAvailable     = True
-            IsAvailableVersionInfo = serverText
+            AvailableVersionInfo = serverText
 
             End If
 
@@ -454,7 +454,7 @@ Verify()
         If IsAvailable = True Then
 
         Dim DownloadNowYN As DialogResult
-        Dim updateMessage = "A new update is found: v" & IsAvailableVersion & vbCrLf & vbCrLf & IsAvailableVersionInfo
+        Dim updateMessage = "A new update is found: v" & AvailableVersion & vbCrLf & vbCrLf & AvailableVersionInfo
             DownloadNowYN = MessageBox.Show(updateMessage & vbCrLf & vbCrLf & "Do you want to download it?", "New Update!", MessageBoxButtons.YesNo, MessageBoxIcon.Information)
 
         If DownloadNowYN = Windows.Forms.DialogResult.Yes Then
@@ -462,7 +462,7 @@ Verify()
             Try
             ' The version text from the server becomes part of the file name, e.g. "2.30" gives
             ' "Par2MultiChecker_v2.30_UE_setup.rar".
-            Process.Start("https://updates.example/par2multichecker/download/Par2MultiChecker_v" & IsAvailableVersion & "_UE_setup.rar")
+            Process.Start("https://updates.example/par2multichecker/download/Par2MultiChecker_v" & AvailableVersion & "_UE_setup.rar")
             Catch ex As Exception
             MsgBox("Cannot open URL to download!" & vbCrLf & vbCrLf & "Please visit the site to download the new update.")
             Finally

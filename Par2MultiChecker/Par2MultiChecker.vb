@@ -25,8 +25,8 @@ Partial Public Class Par2MultiChecker
     Public VerificationLevel As String = "/vl0"
     Public MeText As String = ""
     Private IsAvailable As Boolean
-    Private IsAvailableVersion As String
-    Private IsAvailableVersionInfo As String
+    Private AvailableVersion As String
+    Private AvailableVersionInfo As String
     Private EnableTaskBar As Boolean = True
     Public MainDropVolSampleSub As Boolean = False
     Public MainDropSubFiles As Boolean = False
