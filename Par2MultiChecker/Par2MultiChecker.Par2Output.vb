@@ -59,7 +59,7 @@ Partial Public Class Par2MultiChecker
                         ' example, 250 of 1000 gives "25%". Before the slice count line arrives,
                         ' Val gives 0 and the Double division yields a non-finite result rather
                         ' than throwing.
-                        Dim overallPercent = Format(Val(eDataSliceProgressPluser) / Val(eDataInputSliceCount), "#0%")
+                        Dim overallPercent = Format(Val(eDataSliceProgressTotal) / Val(eDataInputSliceCount), "#0%")
                         Text = Label_Progress.Text.Replace("Progress ", "").Replace(":", "-") & " " & _
                      overallPercent & " : " & rPercent.Value & " - " & MeText
                         ProgressBar_Progress.Maximum = 100
@@ -69,7 +69,7 @@ Partial Public Class Par2MultiChecker
                         ' On other lines the bar switches to slice units: Maximum is the slice
                         ' count and Value is the running total.
                         ProgressBar_Progress.Maximum = Val(eDataInputSliceCount)
-                        ProgressBar_Progress.Value = Val(eDataSliceProgressPluser)
+                        ProgressBar_Progress.Value = Val(eDataSliceProgressTotal)
                     End If
                 Catch ignored As Exception
                 End Try
@@ -187,21 +187,21 @@ Partial Public Class Par2MultiChecker
                 eDataSliceProgress = Regex.Replace(SliceProgressOf.Value, "\s+", "", RegexOptions.IgnoreCase)
                 If SliceProgressOf.Success Then
                     eDataSliceProgress = SliceProgressOf.Value.Replace("/", "")
-                    eDataSliceProgressPluser += Val(eDataSliceProgress)
+                    eDataSliceProgressTotal += Val(eDataSliceProgress)
 
                     ' Par2ItemsNumber must index the current set in both the list and the tree. An
                     ' out-of-range index throws and ends up in the message box.
                     Par2ListView.Items(Par2ItemsNumber).SubItems(1).Text = "Checking" _
-                            & " ( " & Format(Val(eDataSliceProgressPluser) / Val(eDataInputSliceCount), "#0%") & " )"
+                            & " ( " & Format(Val(eDataSliceProgressTotal) / Val(eDataInputSliceCount), "#0%") & " )"
                     Par2ListView.Items(Par2ItemsNumber).EnsureVisible()
 
-                    Label_Percent.Text = Format((Val(eDataSliceProgressPluser) / Val(eDataInputSliceCount)), "#0%")
+                    Label_Percent.Text = Format((Val(eDataSliceProgressTotal) / Val(eDataInputSliceCount)), "#0%")
 
                     ' Pause state is read from the button caption: "Resume" means paused.
                     If ToolButton_PauseResume.Text = "Resume" Then
                         Label_Status.Text = "Paused"
                     Else
-                        Label_Status.Text = "( " & Val(eDataSliceProgressPluser) & " / " & Val(eDataInputSliceCount) & " )"
+                        Label_Status.Text = "( " & Val(eDataSliceProgressTotal) & " / " & Val(eDataInputSliceCount) & " )"
                     End If
 
                     Text = Label_Progress.Text.Replace("Progress ", "").Replace(":", "-") & " " & Label_Percent.Text & " - " & MeText

@@ -110,7 +110,7 @@ Partial Public Class Par2MultiChecker
         Par2ListView_TotalItemCount = Par2ListView.Items.Count
         ToolButton_PauseResume.Text = "Pause"
         Label_Scanning.Text = String.Format("( Overall Completed files  {0} / {1} )", Done_Completed, Par2ListView.Items.Count)
-        Label_Status.Text = ("( " & Val(eDataSliceProgressPluser) & " / " & Val(eDataInputSliceCount) & " )")
+        Label_Status.Text = ("( " & Val(eDataSliceProgressTotal) & " / " & Val(eDataInputSliceCount) & " )")
         ToolButton_PauseResume.Image = My.Resources.pause
         ' InProgress reads this flag and cancels a running extraction, which must not stay paused.
         OperationSkipped = True

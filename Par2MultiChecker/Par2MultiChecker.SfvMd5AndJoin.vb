@@ -340,7 +340,7 @@ NextCodeLineSkipping:
         eDataTotalMissingFiles = 0
         eDataTotalRepaired = 0
         eDataSliceProgress = ""
-        eDataSliceProgressPluser = 0
+        eDataSliceProgressTotal = 0
         eDataTotalBlocksNeeded = ""
         InputFileSlicelost = 0
         eDataTryToRepair = False

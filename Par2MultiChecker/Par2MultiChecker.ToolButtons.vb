@@ -414,7 +414,7 @@ Partial Public Class Par2MultiChecker
                     ' Val turns the progress values into numbers and gives 0 for empty or
                     ' non-numeric text, so the label reads "( 0 / 0 )" before any progress
                     ' arrives.
-                    Label_Status.Text = "( " & Val(eDataSliceProgressPluser) & " / " & Val(eDataInputSliceCount) & " )"
+                    Label_Status.Text = "( " & Val(eDataSliceProgressTotal) & " / " & Val(eDataInputSliceCount) & " )"
                     If Par2ListView.Items(Par2ItemsNumber).SubItems(1).Text = "Repairing..." Then
                         Label_Status.Text = "Repairing..."
                         ' The title is built from the progress label: "Progress ( 3 / 10 ) :"
@@ -441,7 +441,7 @@ Partial Public Class Par2MultiChecker
                     ElseIf ToolButton_PauseResume.Text = "Resume" Then
                         ToolButton_PauseResume.Image = My.Resources.pause
                         ToolButton_PauseResume.Text = "Pause"
-                        Label_Status.Text = "( " & Val(eDataSliceProgressPluser) & " / " & Val(eDataInputSliceCount) & " )"
+                        Label_Status.Text = "( " & Val(eDataSliceProgressTotal) & " / " & Val(eDataInputSliceCount) & " )"
                         ExtractionsPaused = False
                         Par2ListView.Items(Par2ItemsNumber).ForeColor = Color.BlueViolet
                         SetProgressBarTask(Handle, ThumbnailProgressState.Normal)

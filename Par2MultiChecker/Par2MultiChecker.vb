@@ -158,7 +158,7 @@ Partial Public Class Par2MultiChecker
     Private eDataTotalBlocksNeeded As String
     Private eDataTotalRecoveryBlocksAvailable As String
     Private eDataSliceProgress As String
-    Private eDataSliceProgressPluser As Integer
+    Private eDataSliceProgressTotal As Integer
     Private eDataOK As Boolean
     Private eDataIsAborted As Boolean
     Private eDataInvalidPar2 As Boolean
