@@ -21,14 +21,14 @@ Partial Public Class Par2MultiChecker
     Private Sub ContextMenuItem_NZBClub_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ContextMenuItem_NZBClub.Click
         Try
             For Par2Index As Integer = 0 To Par2ListView.SelectedItems.Count - 1
-                GetPar2FileName = Path.GetFileName(Par2ListView.SelectedItems(Par2Index).SubItems(2).Text)
+                SearchTerm = Path.GetFileName(Par2ListView.SelectedItems(Par2Index).SubItems(2).Text)
                 ' Strips a PAR2 volume suffix so the search uses the set's base name, e.g.
                 ' "Show.S01.vol03+04.par2" becomes "Show.S01".
-                GetPar2FileName = Regex.Replace(GetPar2FileName, ".[v]ol\d+(\+)\d+(\.par2)$|_[v]ol\d+(\+)\d+(\.par2)$|-[v]ol\d+(\+)\d+(\.par2)$|\s+[v]ol\d+(\+)\d+(\.par2)$", "", RegexOptions.IgnoreCase)
+                SearchTerm = Regex.Replace(SearchTerm, ".[v]ol\d+(\+)\d+(\.par2)$|_[v]ol\d+(\+)\d+(\.par2)$|-[v]ol\d+(\+)\d+(\.par2)$|\s+[v]ol\d+(\+)\d+(\.par2)$", "", RegexOptions.IgnoreCase)
                 ' Then drops a plain verification extension, e.g. "Show.S01.sfv" becomes
                 ' "Show.S01".
-                GetPar2FileName = Regex.Replace(GetPar2FileName, "\.(par2|sfv|md5)$", "", RegexOptions.IgnoreCase)
-                SearchURL = ("http://www.nzbclub.com/search.aspx?q=" & GetPar2FileName & "&rpp=200")
+                SearchTerm = Regex.Replace(SearchTerm, "\.(par2|sfv|md5)$", "", RegexOptions.IgnoreCase)
+                SearchURL = ("http://www.nzbclub.com/search.aspx?q=" & SearchTerm & "&rpp=200")
                 System.Diagnostics.Process.Start(SearchURL)
             Next
         Catch ex As Exception
@@ -39,10 +39,10 @@ Partial Public Class Par2MultiChecker
     Private Sub ContextMenuItem_NZBSearch_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ContextMenuItem_NZBSearch.Click
         Try
             For Par2Index As Integer = 0 To Par2ListView.SelectedItems.Count - 1
-                GetPar2FileName = Path.GetFileName(Par2ListView.SelectedItems(Par2Index).SubItems(2).Text)
-                GetPar2FileName = Regex.Replace(GetPar2FileName, ".[v]ol\d+(\+)\d+(\.par2)$|_[v]ol\d+(\+)\d+(\.par2)$|-[v]ol\d+(\+)\d+(\.par2)$|\s+[v]ol\d+(\+)\d+(\.par2)$", "", RegexOptions.IgnoreCase)
-                GetPar2FileName = Regex.Replace(GetPar2FileName, "\.(par2|sfv|md5)$", "", RegexOptions.IgnoreCase)
-                SearchURL = ("http://www.nzbsearch.net/search.aspx?q=" & GetPar2FileName & "&st=5")
+                SearchTerm = Path.GetFileName(Par2ListView.SelectedItems(Par2Index).SubItems(2).Text)
+                SearchTerm = Regex.Replace(SearchTerm, ".[v]ol\d+(\+)\d+(\.par2)$|_[v]ol\d+(\+)\d+(\.par2)$|-[v]ol\d+(\+)\d+(\.par2)$|\s+[v]ol\d+(\+)\d+(\.par2)$", "", RegexOptions.IgnoreCase)
+                SearchTerm = Regex.Replace(SearchTerm, "\.(par2|sfv|md5)$", "", RegexOptions.IgnoreCase)
+                SearchURL = ("http://www.nzbsearch.net/search.aspx?q=" & SearchTerm & "&st=5")
                 System.Diagnostics.Process.Start(SearchURL)
             Next
         Catch ex As Exception
@@ -53,10 +53,10 @@ Partial Public Class Par2MultiChecker
     Private Sub ContextMenuItem_MysterBin_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ContextMenuItem_MysterBin.Click
         Try
             For Par2Index As Integer = 0 To Par2ListView.SelectedItems.Count - 1
-                GetPar2FileName = Path.GetFileName(Par2ListView.SelectedItems(Par2Index).SubItems(2).Text)
-                GetPar2FileName = Regex.Replace(GetPar2FileName, ".[v]ol\d+(\+)\d+(\.par2)$|_[v]ol\d+(\+)\d+(\.par2)$|-[v]ol\d+(\+)\d+(\.par2)$|\s+[v]ol\d+(\+)\d+(\.par2)$", "", RegexOptions.IgnoreCase)
-                GetPar2FileName = Regex.Replace(GetPar2FileName, "\.(par2|sfv|md5)$", "", RegexOptions.IgnoreCase)
-                SearchURL = (" http://www.mysterbin.com/search?q=" & GetPar2FileName & "&start=0&nresults=100")
+                SearchTerm = Path.GetFileName(Par2ListView.SelectedItems(Par2Index).SubItems(2).Text)
+                SearchTerm = Regex.Replace(SearchTerm, ".[v]ol\d+(\+)\d+(\.par2)$|_[v]ol\d+(\+)\d+(\.par2)$|-[v]ol\d+(\+)\d+(\.par2)$|\s+[v]ol\d+(\+)\d+(\.par2)$", "", RegexOptions.IgnoreCase)
+                SearchTerm = Regex.Replace(SearchTerm, "\.(par2|sfv|md5)$", "", RegexOptions.IgnoreCase)
+                SearchURL = (" http://www.mysterbin.com/search?q=" & SearchTerm & "&start=0&nresults=100")
                 System.Diagnostics.Process.Start(SearchURL)
             Next
         Catch ex As Exception

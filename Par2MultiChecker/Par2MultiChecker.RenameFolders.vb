@@ -594,14 +594,14 @@ Partial Public Class Par2MultiChecker
             ' shows its message, so later entries are not searched.
             For Par2Index = 0 To Me.Par2ListView.SelectedItems.Count - 1
 
-                Me.GetPar2FileName = Path.GetFileName(Me.Par2ListView.SelectedItems(Par2Index).SubItems(2).Text)
+                Me.SearchTerm = Path.GetFileName(Me.Par2ListView.SelectedItems(Par2Index).SubItems(2).Text)
                 ' Strips a recovery volume suffix so the search uses the set's base name. Example:
                 ' "Show.Name.vol07+08.par2" becomes "Show.Name". A plain "Show.Name.par2" or
                 ' ".sfv" loses only its extension in the next step.
-                Me.GetPar2FileName = Regex.Replace(Me.GetPar2FileName, ".[v]ol\d+(\+)\d+(\.par2)$|_[v]ol\d+(\+)\d+(\.par2)$|-[v]ol\d+(\+)\d+(\.par2)$|\s+[v]ol\d+(\+)\d+(\.par2)$", "", RegexOptions.IgnoreCase)
-                Me.GetPar2FileName = Regex.Replace(Me.GetPar2FileName, "\.(par2|sfv|md5)$", "", RegexOptions.IgnoreCase)
+                Me.SearchTerm = Regex.Replace(Me.SearchTerm, ".[v]ol\d+(\+)\d+(\.par2)$|_[v]ol\d+(\+)\d+(\.par2)$|-[v]ol\d+(\+)\d+(\.par2)$|\s+[v]ol\d+(\+)\d+(\.par2)$", "", RegexOptions.IgnoreCase)
+                Me.SearchTerm = Regex.Replace(Me.SearchTerm, "\.(par2|sfv|md5)$", "", RegexOptions.IgnoreCase)
                 ' The name is percent-encoded so spaces and "+" survive in the query string.
-                Me.SearchURL = ("http://www.binsearch.info/?q=" & Uri.EscapeDataString(Me.GetPar2FileName) & "&max=250&adv_age=&server=")
+                Me.SearchURL = ("http://www.binsearch.info/?q=" & Uri.EscapeDataString(Me.SearchTerm) & "&max=250&adv_age=&server=")
                 Process.Start(Me.SearchURL)
 
             Next
@@ -622,12 +622,12 @@ Partial Public Class Par2MultiChecker
             Dim Par2Index As Integer
             For Par2Index = 0 To Me.Par2ListView.SelectedItems.Count - 1
 
-                Me.GetPar2FileName = Path.GetFileName(Me.Par2ListView.SelectedItems(Par2Index).SubItems(2).Text)
+                Me.SearchTerm = Path.GetFileName(Me.Par2ListView.SelectedItems(Par2Index).SubItems(2).Text)
                 ' Same name reduction as the other search, so both sites receive the same query
                 ' text.
-                Me.GetPar2FileName = Regex.Replace(Me.GetPar2FileName, ".[v]ol\d+(\+)\d+(\.par2)$|_[v]ol\d+(\+)\d+(\.par2)$|-[v]ol\d+(\+)\d+(\.par2)$|\s+[v]ol\d+(\+)\d+(\.par2)$", "", RegexOptions.IgnoreCase)
-                Me.GetPar2FileName = Regex.Replace(Me.GetPar2FileName, "\.(par2|sfv|md5)$", "", RegexOptions.IgnoreCase)
-                Me.SearchURL = ("http://www.nzbindex.nl/search/?q=" & Uri.EscapeDataString(Me.GetPar2FileName) & "&age=&max=250&sort=agedesc&minsize=&maxsize=&dq=&poster=&nfo=&hidespam=0&hidespam=1&more=0")
+                Me.SearchTerm = Regex.Replace(Me.SearchTerm, ".[v]ol\d+(\+)\d+(\.par2)$|_[v]ol\d+(\+)\d+(\.par2)$|-[v]ol\d+(\+)\d+(\.par2)$|\s+[v]ol\d+(\+)\d+(\.par2)$", "", RegexOptions.IgnoreCase)
+                Me.SearchTerm = Regex.Replace(Me.SearchTerm, "\.(par2|sfv|md5)$", "", RegexOptions.IgnoreCase)
+                Me.SearchURL = ("http://www.nzbindex.nl/search/?q=" & Uri.EscapeDataString(Me.SearchTerm) & "&age=&max=250&sort=agedesc&minsize=&maxsize=&dq=&poster=&nfo=&hidespam=0&hidespam=1&more=0")
                 Process.Start(Me.SearchURL)
 
             Next

@@ -199,7 +199,7 @@ Partial Public Class Par2MultiChecker
     ''' That compiles only while Option Strict is Off.
     ''' </summary>
     Dim DirSize
-    Dim GetPar2FileName As String = ""
+    Dim SearchTerm As String = ""
     Dim SearchURL As String = ""
     Dim ArchivesType As String
     Dim ARCHIVE_ERROR As Boolean
