@@ -448,7 +448,7 @@ Partial Public Class Par2MultiChecker
         ContextMenuQueueList.Update()
     End Sub
 
-    Private Sub Par2ContextMenuStrip_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuQueueList.Opening
+    Private Sub ContextMenuQueueList_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuQueueList.Opening
         ' With nothing selected the menu is cancelled. Each later SelectedItems(0) access then
         ' fails and is passed over by On Error Resume Next instead of ending the handler.
         On Error Resume Next

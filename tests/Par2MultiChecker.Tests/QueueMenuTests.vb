@@ -84,7 +84,7 @@ Public Class QueueMenuTests
     Public Sub TheMenuOpensOnlyOnASelectionAndOffersWhatTheRowAllows()
         Using app As New App()
             Queue(app, "a.par2")
-            Dim opening As MethodInfo = GetType(MainForm).GetMethod("Par2ContextMenuStrip_Opening", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Dim opening As MethodInfo = GetType(MainForm).GetMethod("ContextMenuQueueList_Opening", BindingFlags.NonPublic Or BindingFlags.Instance)
             Dim args As New CancelEventArgs()
             opening.Invoke(app.Form, {Nothing, args})
             Assert.True(args.Cancel)
