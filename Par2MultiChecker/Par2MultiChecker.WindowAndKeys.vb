@@ -7,15 +7,6 @@ Imports Par2MultiChecker.WinTaskbar.Controls
 Partial Public Class Par2MultiChecker
     Inherits System.Windows.Forms.Form
 
-    'Store Settings File in AppData Folder
-
-    'Make SubFoldersListBox Public To Add Directories For ListBoxDropped SubDirectories Files To Verify Them
-    'tells whether the form has already been shown or not
-    'move windows near the screen edge
-    'Drag & Drop
-    'Detect If Drag and Drop Files Or Add files Buttons Files
-    'When Press ESC Key To Cancel BackgroundSFV in MultiSFV
-
     Private Sub Par2MultiChecker_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 
         Dim qResult As Microsoft.VisualBasic.MsgBoxResult
