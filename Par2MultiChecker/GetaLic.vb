@@ -24,9 +24,8 @@ Public Class GetaLic
                                                   Optional ByVal fontType As FontStyle = FontStyle.Bold)
         Dim x As Integer, y As Integer
         Dim searchText As String = str
-        ' This is used as the search end bound, not the start: Find scans from x to the end of the
-        ' text.
-        Dim startIndex As Integer = RichTextBoxControl.TextLength
+        ' Find scans from x to the end of the text.
+        Dim endIndex As Integer = RichTextBoxControl.TextLength
         ' 1st firstIndex will be at 0
         x = 0
         ' Last occurrence of searchText -- case sensitive
@@ -35,8 +34,8 @@ Public Class GetaLic
         ' once x passes the last match at y. With "ab ab" and "ab", y=3: matches are colored at 0
         ' and 3, then x=4 ends the loop. When the text has no match, y is -1 and nothing changes.
         Do While x <= y
-            ' Find searchText between startindex and EndIndex and select it
-            RichTextBoxControl.Find(searchText, x, startIndex, RichTextBoxFinds.MatchCase)
+            ' Find searchText between x and endIndex and select it
+            RichTextBoxControl.Find(searchText, x, endIndex, RichTextBoxFinds.MatchCase)
             RichTextBoxControl.SelectionColor = strColor
             ' Set font
             RichTextBoxControl.SelectionFont = New Font(RichTextBoxControl.Font, fontType)
